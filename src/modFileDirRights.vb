@@ -20,6 +20,8 @@ Module modFileDirRights
 
         Dim bolAllDone As Boolean = False
 
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Return SetAccountRightsUnix(strPath)
+
         Try
 
             Dim fSecurity As FileSecurity = File.GetAccessControl(strPath, AccessControlSections.Access)
@@ -134,6 +136,8 @@ Module modFileDirRights
 
         aktAccountRights.bolInOrdnung = False
         aktAccountRights.strMeldung = ""
+
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Return CheckAccountRightsUnix(strPath, aktAccountRights)
 
         Try
 
@@ -292,6 +296,55 @@ Module modFileDirRights
         Return aktAccountRights
     End Function
 
+
+    ''' <summary>
+    ''' Ohne ACLs (Linux, macOS): Jeder erhält Lesen und Schreiben (Ordner auch Durchsuchen) über die
+    ''' Berechtigungsbits des Dateisystems.
+    ''' </summary>
+    Private Function SetAccountRightsUnix(ByVal strPath As String) As Boolean
+        Dim aktStat As Mono.Unix.Native.Stat
+        strPath = strPath.Replace("\", "/")
+        If Mono.Unix.Native.Syscall.stat(strPath, aktStat) <> 0 Then Return False
+        Dim aktModus As Mono.Unix.Native.FilePermissions = Mono.Unix.Native.FilePermissions.S_IRUSR Or Mono.Unix.Native.FilePermissions.S_IWUSR Or Mono.Unix.Native.FilePermissions.S_IRGRP Or Mono.Unix.Native.FilePermissions.S_IWGRP Or Mono.Unix.Native.FilePermissions.S_IROTH Or Mono.Unix.Native.FilePermissions.S_IWOTH
+        If Directory.Exists(strPath) Then aktModus = aktModus Or Mono.Unix.Native.FilePermissions.S_IXUSR Or Mono.Unix.Native.FilePermissions.S_IXGRP Or Mono.Unix.Native.FilePermissions.S_IXOTH
+        Return Mono.Unix.Native.Syscall.chmod(strPath, (aktStat.st_mode And Mono.Unix.Native.FilePermissions.ALLPERMS) Or aktModus) = 0
+    End Function
+
+    ''' <summary>
+    ''' Ohne ACLs: die Rechte des Benutzers aus den Berechtigungsbits (Besitzer, Gruppe oder Andere),
+    ''' Rechte ändern und Besitz übernehmen nur als Besitzer.
+    ''' </summary>
+    Private Function CheckAccountRightsUnix(ByVal strPath As String, ByVal aktAccountRights As AccessRightsDetail) As AccessRightsDetail
+        Dim aktStat As Mono.Unix.Native.Stat
+        If Mono.Unix.Native.Syscall.stat(strPath.Replace("\", "/"), aktStat) <> 0 Then
+            aktAccountRights.strMeldung = "Der Pfad " & strPath & " ist nicht vorhanden."
+            Return aktAccountRights
+        End If
+        Dim intBits As Integer = CInt(aktStat.st_mode And Mono.Unix.Native.FilePermissions.ALLPERMS)
+        Dim bolBesitzer As Boolean = (aktStat.st_uid = Mono.Unix.Native.Syscall.geteuid())
+        If bolBesitzer Then
+            intBits = intBits >> 6
+        ElseIf aktStat.st_gid = Mono.Unix.Native.Syscall.getegid() Then
+            intBits = intBits >> 3
+        End If
+        With aktAccountRights
+            .bolRead = (intBits And 4) <> 0
+            .bolWrite = (intBits And 2) <> 0
+            .bolTraverse = (intBits And 1) <> 0
+            .bolReadAttributes = .bolRead : .bolReadExtendedAttributes = .bolRead : .bolReadData = .bolRead
+            .bolListDirectory = .bolRead : .bolReadPermissions = .bolRead
+            .bolWriteData = .bolWrite : .bolCreateFiles = .bolWrite : .bolAppendData = .bolWrite
+            .bolCreateDirectories = .bolWrite : .bolWriteAttributes = .bolWrite : .bolWriteExtendedAttributes = .bolWrite
+            .bolDelete = .bolWrite : .bolDeleteSubdirectoriesAndFiles = .bolWrite
+            .bolExecuteFile = .bolTraverse
+            .bolReadAndExecute = .bolRead And .bolTraverse
+            .bolModify = .bolRead And .bolWrite
+            .bolChangePermissions = bolBesitzer : .bolTakeOwnership = bolBesitzer
+            .bolFullControl = bolBesitzer And .bolModify
+            .bolInOrdnung = True
+        End With
+        Return aktAccountRights
+    End Function
 
     Public Sub MakeAccountRightsTable(ByVal aktAccountRights As AccessRightsDetail, ByRef dtAktDaten As DataTable)
 

@@ -51,6 +51,47 @@ Module modForm
             End If
         Next mdiChild
     End Sub
-  
+
+    ''' <summary>
+    ''' Liest Position, Größe und Zustand des Hauptfensters aus Settings.xml im Datenordner.
+    ''' </summary>
+    Public Sub GetFormStart()
+        Try
+            If Not IO.File.Exists(strSYSDBPfad & "\Settings.xml") Then Exit Sub
+            Dim dsStart As New DataSet
+            dsStart.ReadXml(strSYSDBPfad & "\Settings.xml")
+            Dim dr As DataRow = dsStart.Tables("FormStart").Rows(0)
+            aktfrmHaupt.StartPosition = FormStartPosition.Manual
+            aktfrmHaupt.Bounds = New Rectangle(CInt(dr("Links")), CInt(dr("Oben")), CInt(dr("Breite")), CInt(dr("Hoehe")))
+            aktfrmHaupt.WindowState = CType(CInt(dr("Zustand")), FormWindowState)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Sichert Position, Größe und Zustand des Hauptfensters; minimiert zählt als normal.
+    ''' </summary>
+    Public Sub SetFormStart()
+        Try
+            Dim dtStart As New DataTable("FormStart")
+            For Each strSpalte As String In New String() {"Links", "Oben", "Breite", "Hoehe", "Zustand"}
+                dtStart.Columns.Add(strSpalte, GetType(Integer))
+            Next
+            Dim aktBereich As Rectangle = If(aktfrmHaupt.WindowState = FormWindowState.Normal, aktfrmHaupt.Bounds, aktfrmHaupt.RestoreBounds)
+            Dim intZustand As Integer = If(aktfrmHaupt.WindowState = FormWindowState.Maximized, FormWindowState.Maximized, FormWindowState.Normal)
+            dtStart.Rows.Add(aktBereich.Left, aktBereich.Top, aktBereich.Width, aktBereich.Height, intZustand)
+            dtStart.WriteXml(strSYSDBPfad & "\Settings.xml")
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' True nur auf einer Server-Ausgabe von Windows (ProductType ServerNT oder LanmanNT).
+    ''' </summary>
+    Public Function GetOSISServer() As Boolean
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Return False
+        Dim strTyp As String = CStr(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\ProductOptions", "ProductType", "WinNT"))
+        Return strTyp = "ServerNT" Or strTyp = "LanmanNT"
+    End Function
 
 End Module
