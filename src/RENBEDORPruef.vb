@@ -19,11 +19,11 @@ Public Class RENBEDORPruefbuch
 
 
     ''' <summary>
-    ''' All calls go to this fixed endpoint unless a caller sets Url afterwards.
+    ''' All calls go to the address in the setting LorriFen_RENBEDORPruefbuch unless a caller sets Url afterwards.
     ''' </summary>
     Public Sub New()
             MyBase.New()
-            Me.Url = "https://www.pruefbuch-service.example/RENBEDORPruef7/RENBEDORPruef.asmx"
+            Me.Url = My.Settings.LorriFen_RENBEDORPruefbuch
         End Sub
 
     ''' <summary>
