@@ -152,3 +152,22 @@ Namespace Infragistics.Win
     End Class
 
 End Namespace
+
+Namespace Infragistics.Shared
+
+    ' Hält die vom Programm übersetzten Texte (Resources.Customizer der einzelnen Controls)
+    Public Class ResourceCustomizer
+        Private ReadOnly dicTexte As New Dictionary(Of String, String)
+
+        Public Sub SetCustomizedString(ByVal strName As String, ByVal strText As String)
+            dicTexte(strName) = strText
+        End Sub
+
+        Public Function GetCustomizedString(ByVal strName As String) As String
+            Dim strText As String = Nothing
+            dicTexte.TryGetValue(strName, strText)
+            Return strText
+        End Function
+    End Class
+
+End Namespace
