@@ -65,6 +65,7 @@ Namespace Infragistics.Win.UltraWinEditors
         Implements ISupportInitialize
 
         Private objLetzterWert As Object
+        Private bolStill As Boolean
 
         Public Event ValueChanged As EventHandler
         Public Event ItemNotInList(ByVal sender As Object, ByVal e As ValidationErrorEventArgs)
@@ -87,18 +88,29 @@ Namespace Infragistics.Win.UltraWinEditors
             End Get
             Set(value As Object)
                 Dim strWert As String = If(value Is Nothing OrElse IsDBNull(value), "", value.ToString())
-                For intIndex As Integer = 0 To Items.Count - 1
-                    If strWert <> "" AndAlso Convert.ToString(Wert(intIndex)) = strWert Then
-                        SelectedIndex = intIndex
-                        Exit Property
-                    End If
+                Dim intIndex As Integer = -1
+                For i As Integer = 0 To Items.Count - 1
+                    If strWert <> "" AndAlso Convert.ToString(Wert(i)) = strWert Then intIndex = i
                 Next
-                SelectedIndex = -1
-                Text = strWert
+                bolStill = True
+                SelectedIndex = intIndex
+                If intIndex < 0 AndAlso Text <> strWert Then Text = strWert
+                bolStill = False
+                WertPruefen()
             End Set
         End Property
 
+        ' Nach dem Binden ist nichts gewählt
+        Protected Overrides Sub OnDataSourceChanged(e As EventArgs)
+            bolStill = True
+            MyBase.OnDataSourceChanged(e)
+            SelectedIndex = -1
+            bolStill = False
+            WertPruefen()
+        End Sub
+
         Private Sub WertPruefen()
+            If bolStill Then Exit Sub
             Dim objWert As Object = Value
             If Not Equals(objWert, objLetzterWert) Then
                 objLetzterWert = objWert

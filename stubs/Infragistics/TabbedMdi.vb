@@ -82,7 +82,9 @@ Namespace Infragistics.Win.UltraWinTabbedMdi
         ' Die Leiste wird direkt vor dem MDI-Bereich angedockt und liegt so darüber
         Private Sub LeisteEinordnen()
             Dim mdiBereich As MdiClient = frmEltern.Controls.OfType(Of MdiClient)().FirstOrDefault()
-            If mdiBereich IsNot Nothing Then frmEltern.Controls.SetChildIndex(tsTabs, frmEltern.Controls.GetChildIndex(mdiBereich) + 1)
+            If mdiBereich Is Nothing Then Exit Sub
+            frmEltern.Controls.SetChildIndex(tsTabs, frmEltern.Controls.Count - 1)
+            frmEltern.Controls.SetChildIndex(tsTabs, frmEltern.Controls.GetChildIndex(mdiBereich) + 1)
         End Sub
 
         Private Sub KindAktiviert()

@@ -314,9 +314,13 @@ Namespace Infragistics.Win.UltraWinToolbars
                 Return frmForm
             End Get
             Set(value As Control)
+                ' Das Menü wird zuerst angedockt und liegt so ganz oben
                 frmForm = value
                 frmForm.Controls.Add(msMenue)
-                AddHandler frmForm.HandleCreated, Sub() Aufbau()
+                AddHandler frmForm.HandleCreated, Sub()
+                                                      msMenue.SendToBack()
+                                                      Aufbau()
+                                                  End Sub
                 AddHandler frmForm.MdiChildActivate, Sub() AlleAktualisieren()
                 AddHandler frmForm.VisibleChanged, Sub() AlleAktualisieren()
                 AddHandler frmForm.FormClosed, Sub() AlleAktualisieren()
@@ -331,9 +335,7 @@ Namespace Infragistics.Win.UltraWinToolbars
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 
-        ' Das Menü wird zuerst angedockt und liegt so ganz oben
         Public Sub EndInit() Implements ISupportInitialize.EndInit
-            msMenue.SendToBack()
         End Sub
 
         ' Manager des MDI-Elternfensters, solange dieses Formular dort das aktive Kind ist
@@ -382,6 +384,7 @@ Namespace Infragistics.Win.UltraWinToolbars
                 tabAkt.Ribbon = mgr.Ribbon
                 Dim mnuTab As New ToolStripMenuItem(tabAkt.Caption)
                 If fnTab(tabAkt) Is Ribbon.SelectedTab Then mnuTab.Font = New Font(msMenue.Font, FontStyle.Bold)
+                mnuTab.DropDown.Font = msMenue.Font
                 For Each grpAkt As RibbonGroup In tabAkt.Groups.Where(Function(g) g.Visible)
                     If mnuTab.DropDownItems.Count > 0 Then mnuTab.DropDownItems.Add(New ToolStripSeparator)
                     For Each toolAkt As ToolBase In grpAkt.Tools
