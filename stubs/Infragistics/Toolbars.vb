@@ -319,6 +319,7 @@ Namespace Infragistics.Win.UltraWinToolbars
                 frmForm.Controls.Add(msMenue)
                 AddHandler frmForm.HandleCreated, Sub()
                                                       msMenue.SendToBack()
+                                                      If frmForm.IsMdiContainer Then frmForm.MainMenuStrip = msMenue
                                                       Aufbau()
                                                   End Sub
                 AddHandler frmForm.MdiChildActivate, Sub() AlleAktualisieren()
