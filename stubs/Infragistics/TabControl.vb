@@ -4,15 +4,12 @@ Namespace Infragistics.Win.UltraWinTabs
 
     Public Enum TabCloseButtonVisibility
         [Default]
-        Always
         Never
     End Enum
 
     Public Enum TabCloseButtonLocation
         [Default]
-        None
         Tab
-        HeaderArea
     End Enum
 
 End Namespace
@@ -21,8 +18,6 @@ Namespace Infragistics.Win.UltraWinTabControl
 
     Public Enum ViewStyle
         [Default]
-        Standard
-        Office2003
         Office2007
     End Enum
 

@@ -5,8 +5,6 @@ Namespace Infragistics.Win.UltraWinTabbedMdi
 
     Public Enum ViewStyle
         [Default]
-        Standard
-        Office2003
         Office2007
     End Enum
 

@@ -9,33 +9,28 @@ Namespace Infragistics.Win.UltraWinToolbars
         Bottom
         Left
         Right
-        Floating
     End Enum
 
     Public Enum RibbonToolSize
         [Default]
-        ImageOnly
         Normal
         Large
     End Enum
 
     Public Enum ToolbarStyle
         [Default]
-        Office2003
         Office2007
     End Enum
 
     Public Enum FileMenuStyle
         [Default]
         None
-        ApplicationMenu
     End Enum
 
     Public Enum MenuAnimationStyle
         [Default]
         None
         Slide
-        Fade
     End Enum
 
     Public Class Resources

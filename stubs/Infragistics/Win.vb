@@ -25,7 +25,6 @@ Namespace Infragistics.Win
         [Default]
         Opaque
         Transparent
-        UseAlphaLevel
     End Enum
 
     Public Enum UIElementBorderStyle
@@ -33,18 +32,11 @@ Namespace Infragistics.Win
         None
         Solid
         Dotted
-        Dashed
-        Inset
-        Raised
-        Rounded1
-        Rounded4
     End Enum
 
     Public Enum UIElementButtonStyle
         [Default]
-        Button
         ButtonSoft
-        Flat
         Office2003ToolbarButton
         Office2007RibbonButton
     End Enum
@@ -53,12 +45,10 @@ Namespace Infragistics.Win
         [Default]
         None
         Vertical
-        Horizontal
     End Enum
 
     Public Enum ImageBackgroundStyle
         [Default]
-        Centered
         Stretched
         Tiled
     End Enum
@@ -72,8 +62,6 @@ Namespace Infragistics.Win
     Public Enum AutoCompleteMode
         [Default]
         None
-        Append
-        Suggest
         SuggestAppend
     End Enum
 
