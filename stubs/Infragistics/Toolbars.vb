@@ -365,6 +365,9 @@ Namespace Infragistics.Win.UltraWinToolbars
             bolAusstehend = False
             If frmForm Is Nothing OrElse frmForm.IsDisposed Then Exit Sub
             Dim lstMenues As New List(Of KeyValuePair(Of Integer, ToolStripMenuItem))
+            For Each tabAkt As RibbonTab In Ribbon.Tabs
+                tabAkt.Ribbon = Ribbon
+            Next
             If Ribbon.Visible Then MenuesHinzufuegen(lstMenues, Me, Function(t) t)
             Dim frmKind As Form = frmForm.ActiveMdiChild
             Dim mgrKind As UltraToolbarsManager = lstManager.FirstOrDefault(Function(m) frmKind IsNot Nothing AndAlso m.frmForm Is frmKind)
@@ -377,7 +380,6 @@ Namespace Infragistics.Win.UltraWinToolbars
         ' Ein Menü je sichtbarem Tab von mgr; fnTab gibt den Tab, der hier für ihn steht
         Private Sub MenuesHinzufuegen(ByVal lstMenues As List(Of KeyValuePair(Of Integer, ToolStripMenuItem)), ByVal mgr As UltraToolbarsManager, ByVal fnTab As Func(Of RibbonTab, RibbonTab))
             For Each tabAkt As RibbonTab In mgr.Ribbon.Tabs.Where(Function(t) t.Visible)
-                tabAkt.Ribbon = mgr.Ribbon
                 Dim mnuTab As New ToolStripMenuItem(tabAkt.Caption)
                 If fnTab(tabAkt) Is Ribbon.SelectedTab Then mnuTab.Font = New Font(msMenue.Font, FontStyle.Bold)
                 mnuTab.DropDown.Font = msMenue.Font
