@@ -650,7 +650,7 @@ Public Class frmHaupt
     Private Sub frmHaupt_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Try
             Call SetFormStart()
-            Application.Exit()
+            If e.CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
             Application.ExitThread()
         Catch ex As System.Exception
         End Try
