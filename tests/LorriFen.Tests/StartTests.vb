@@ -3,9 +3,8 @@
 ''' </summary>
 Public Class StartTests
 
-    <Fact>
-    Public Sub ErsterStartLegtDatenAnUndZeigtNurDieFreienRegisterkarten()
-        Dim strOrdner As String = NeuerDatenordner(False)
+    ''' <summary>Öffnet das Hauptfenster; der Lizenz-Assistent (keine Lizenz) wird abgebrochen.</summary>
+    Private Function HauptfensterStarten() As frmHaupt
         Dim bolAssistent As Boolean = False
         DialogBeantworten(Of frmLizenzAssistent)(Sub(f)
                                                       bolAssistent = True
@@ -14,6 +13,13 @@ Public Class StartTests
         Dim frmH As New frmHaupt
         frmH.Show()
         Assert.True(Warten(Function() bolAssistent AndAlso frmH.Enabled))
+        Return frmH
+    End Function
+
+    <Fact>
+    Public Sub ErsterStartLegtDatenAnUndZeigtNurDieFreienRegisterkarten()
+        Dim strOrdner As String = NeuerDatenordner(False)
+        Dim frmH As frmHaupt = HauptfensterStarten()
         Assert.True(File.Exists(Path.Combine(strOrdner, "RENBEDORPruef7.fgd")))
         Assert.True(File.Exists(Path.Combine(strOrdner, "RENBEDORPruef7User.fgd")))
         Assert.NotNull(dtPruefbuch)
@@ -26,8 +32,27 @@ Public Class StartTests
             Assert.Same(.Tabs("Lizenz"), .SelectedTab)
         End With
         Assert.Matches("^\d{8}$", strSYSMachineID)
+        frmH.Bounds = New Rectangle(20, 30, 900, 600)
         frmH.Close()
         Assert.True(File.Exists(Path.Combine(strOrdner, "Settings.xml")))
+
+        ' Zweiter Start: die Dateien bleiben (Proxy-Eintrag wird gelesen), die Fensterlage auch
+        SqlAusfuehren(Path.Combine(strOrdner, "RENBEDORPruef7.fgd"), "INSERT INTO vgProxy (IDProxy, ProxyServer, ProxyAuthType) VALUES (?,?,?)", Guid.NewGuid().ToString(), "proxy.test:3128", 1)
+        frmH = HauptfensterStarten()
+        Assert.Equal("proxy.test:3128", strSYSProxyServer)
+        Assert.Equal(New Rectangle(20, 30, 900, 600), frmH.Bounds)
+        frmH.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RechtepruefungUnterscheidetSchreibbarenUndSchreibgeschuetztenOrdner()
+        Dim strOrdner As String = NeuerDatenordner()
+        Assert.True(CheckAccountRights(strOrdner).bolWrite)
+        Dim strGeschuetzt As String = Directory.CreateDirectory(Path.Combine(strOrdner, "nurLesen")).FullName
+        Mono.Unix.Native.Syscall.chmod(strGeschuetzt, Mono.Unix.Native.FilePermissions.S_IRUSR Or Mono.Unix.Native.FilePermissions.S_IXUSR)
+        Dim aktRechte As AccessRightsDetail = CheckAccountRights(strGeschuetzt)
+        Assert.True(aktRechte.bolInOrdnung AndAlso aktRechte.bolRead)
+        Assert.False(aktRechte.bolWrite Or aktRechte.bolFullControl)
     End Sub
 
 End Class
