@@ -25,7 +25,7 @@ Public Module Testdaten
         Dim strID As String = Guid.NewGuid().ToString()
         Dim strDatei As String = Path.Combine(strSYSDBPfad, "RENBEDORPruef7.fgd")
         SqlAusfuehren(strDatei, "INSERT INTO staPruefbuch (IDPruefbuch, Bezeichnung, LBVIVersion, ONLVSchema, ONLVSchemaNamespaceUri, GueltigAb, GueltigBis, nAktiv, Aenderung) VALUES (?,?,?,?,?,?,?,?,?)",
-                      strID, strBezeichnung, "7", LoadTextToBase64(strSchemaXsd), strNamespace, datGueltigAb, datGueltigAb.AddYears(5), True, Now)
+                      strID, strBezeichnung, "7", LoadTextToBase64(strSchemaXsd), strNamespace, datGueltigAb, datGueltigAb.AddYears(5), False, Now)
         Dim intZeile As Integer = 0
         For Each arrZeile() As String In arrZeilen
             intZeile += 1
