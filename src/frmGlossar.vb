@@ -17,7 +17,7 @@ Public Class frmGlossar
         Dim rtfInhalt As String = ""
 
         Try
-            Dim assembly As System.Reflection.Assembly = System.Reflection.Assembly.LoadFrom(System.Windows.Forms.Application.ExecutablePath)
+            Dim assembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
             ' The name must match the embedded resource exactly; otherwise no stream is returned
             ' and the reader below throws.
             stream = assembly.GetManifestResourceStream("LorriFen.Kurzbeschreibung_Spaltenaufbau.rtf")

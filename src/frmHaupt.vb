@@ -74,31 +74,31 @@ Public Class frmHaupt
                 '###     RENBEDOR Menu
                 '#############################################################################################################
             Case "mnuRENBEDORHomepage"
-                Process.Start("https://www.publisher.example/")
+                AdresseOeffnen("https://www.publisher.example/")
             Case "mnuRENBEDORNewsletter"
-                Process.Start("https://www.publisher.example/default.aspx?loc=newsletter")
+                AdresseOeffnen("https://www.publisher.example/default.aspx?loc=newsletter")
             Case "mnuRENBEDORShop"
-                Process.Start("https://www.publisher.example/shop/agliste.aspx?ID=f2f70734-c757-4db2-bfad-c6d662fd244c")
+                AdresseOeffnen("https://www.publisher.example/shop/agliste.aspx?ID=f2f70734-c757-4db2-bfad-c6d662fd244c")
             Case "mnuRENBEDORVeranstaltungen"
-                Process.Start("https://www.publisher.example/default.aspx?loc=veranstaltungen")
+                AdresseOeffnen("https://www.publisher.example/default.aspx?loc=veranstaltungen")
             Case "mnuRENBEDORPublikationen"
-                Process.Start("https://www.publisher.example/default.aspx?loc=publikationen")
+                AdresseOeffnen("https://www.publisher.example/default.aspx?loc=publikationen")
             Case "butRENBEDORStrassenwesen"
-                Process.Start("https://www.publisher.example/default.aspx?loc=rvs")
+                AdresseOeffnen("https://www.publisher.example/default.aspx?loc=rvs")
             Case "butRENBEDOREisenbahnwesen"
-                Process.Start("https://www.publisher.example/default.aspx?loc=rve")
+                AdresseOeffnen("https://www.publisher.example/default.aspx?loc=rve")
             Case "butRENBEDORWoerterbuch"
-                Process.Start("https://www.publisher.example/default.aspx?loc=woerterbuch")
+                AdresseOeffnen("https://www.publisher.example/default.aspx?loc=woerterbuch")
             Case "butRENBEDORLeistungsbeschreibungen"
-                Process.Start("https://www.publisher.example/cms/default.aspx?ID=422b9d15-5b75-4631-8aab-02be145641fc")
+                AdresseOeffnen("https://www.publisher.example/cms/default.aspx?ID=422b9d15-5b75-4631-8aab-02be145641fc")
             Case "mnuRENBEDORKontakt"
-                Process.Start("https://www.publisher.example/default.aspx?loc=kontakt")
+                AdresseOeffnen("https://www.publisher.example/default.aspx?loc=kontakt")
             Case "mnuRENBEDOROrganisation"
-                Process.Start("https://www.publisher.example/default.aspx?loc=organisation")
+                AdresseOeffnen("https://www.publisher.example/default.aspx?loc=organisation")
             Case "mnuRENBEDORSuchen"
-                Process.Start("https://www.publisher.example/default.aspx?loc=suchen")
+                AdresseOeffnen("https://www.publisher.example/default.aspx?loc=suchen")
             Case "butRENBEDORAuthentischeInterpretationen"
-                Process.Start("https://www.publisher.example/publikationen/interpretationen.aspx")
+                AdresseOeffnen("https://www.publisher.example/publikationen/interpretationen.aspx")
 
             '#############################################################################################################
             '###     Protokolle
@@ -149,15 +149,15 @@ Public Class frmHaupt
                     MessageBox.Show(myActiveDesktop, "Diese Anwendung wird nicht als Administrator ausgeführt." & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Um eine Konfiguration zu ändern, muss die Anwendung als Administrator ausgeführt werden!", "Proxy", MessageBoxButtons.OK, MessageBoxIcon.Stop)
                 End If
             Case "mnuHilfeCopyright"
-                Process.Start("https://www.publisher.example/cms/default.aspx?ID=22af23a7-6ed4-4985-8bd4-4bc1e525b4ba")
+                AdresseOeffnen("https://www.publisher.example/cms/default.aspx?ID=22af23a7-6ed4-4985-8bd4-4bc1e525b4ba")
             Case "mnuHelpGlossar"
                 openFormShowDialogOhne("frmGlossar")
             Case "mnuHilfeProblemmeldung senden"
-                Process.Start("mailto:office@publisher.example?subject=Prüfbuch%20Problemmeldung")
+                AdresseOeffnen("mailto:office@publisher.example?subject=Prüfbuch%20Problemmeldung")
             Case "mnuHilfeAngebotAbokunden"
-                Process.Start("https://www.publisher.example/leistungsbeschreibungen/kommentare.aspx?ID=LB-VI")
+                AdresseOeffnen("https://www.publisher.example/leistungsbeschreibungen/kommentare.aspx?ID=LB-VI")
             Case "mnuHilfeHilfe"
-                Process.Start("https://www.publisher.example/cms/getfile.aspx?P=\Web2016\LB-VI\Pruefbuch\Anleitung_Pruefbuch.pdf")
+                AdresseOeffnen("https://www.publisher.example/cms/getfile.aspx?P=\Web2016\LB-VI\Pruefbuch\Anleitung_Pruefbuch.pdf")
             Case "mnuHelpInfo"
                 openFormShowDialogOhne("frmInfo")
             Case "mnuSoftwareUpdateOnline"
@@ -202,6 +202,10 @@ Public Class frmHaupt
 
                 End If
         End Select
+    End Sub
+    ' Adresse an Browser bzw. Mailprogramm; Monos Process.Start(Adresse) erreicht xdg-open nicht
+    Private Sub AdresseOeffnen(ByVal strAdresse As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", """" & strAdresse & """") Else Process.Start(strAdresse)
     End Sub
     Private Sub openFormShowDialog(ByVal strFormName As String)
         Dim objForm As Form = GetFormByName(strFormName)
