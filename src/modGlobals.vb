@@ -53,7 +53,6 @@ Module modGlobals
     Public strConnectionUserWrite As String = "Provider='Microsoft.Jet.OLEDB.4.0';Jet OLEDB:Database Password='<DB_PASSWORD>';Jet OLEDB:Database Locking Mode=0;Data Source='" & strSYSDBUserPfad & "\RENBEDORPruef7User.fgd';"
     Public strSYSDirectoryProtokolle As String = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\RENBEDORPruef7\Protokolle"
 
-    Public strSYSUpdateGetFile As String = "https://www.pruefbuch-service.example/RENBEDORPruef7/getit.aspx"
     Public strSYSUpdateDatei As String = "RENBEDORPruefUpdate.exe"
     Public bolSYSInAdminGroup As Boolean = False
     Public bolSYSRunAsAdmin As Boolean = False
