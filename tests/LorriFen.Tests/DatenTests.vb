@@ -29,9 +29,9 @@ Public Class DatenTests
         SqlAusfuehren(strHaupt, "INSERT INTO staLizenzenNews (IDLizenzenNews, Bezeichnung, Inhalt, AenderungVon) VALUES (?,?,?,?)",
                       Guid.NewGuid().ToString(), "PrintTabelleConfig", aktSchreiber.ToString(), strSYSArbeitsplatz)
         ' nAktiv gesetzt = nicht aktiv: nur das andere Buch wird geladen
-        PruefbuchSpeichern("Buch alt", "urn:test:onlv", ModulTests.strTestXsd, New Date(2020, 1, 1))
+        Dim strIDAlt As String = PruefbuchSpeichern("Buch alt", "urn:test:onlv", ModulTests.strTestXsd, New Date(2020, 1, 1))
         Dim strID As String = PruefbuchSpeichern("Buch", "urn:test:onlv", ModulTests.strTestXsd, New Date(2024, 1, 1))
-        SqlAusfuehren(strHaupt, "UPDATE staPruefbuch SET nAktiv = ? WHERE IDPruefbuch = ?", False, strID)
+        SqlAusfuehren(strHaupt, "UPDATE staPruefbuch SET nAktiv = ? WHERE IDPruefbuch = ?", True, strIDAlt)
         SqlAusfuehren(Path.Combine(strSYSDBUserPfad, "RENBEDORPruef7User.fgd"), "INSERT INTO staProjekte (IDProjekt, IDPruefbuch, Projektkennung, Erstelldatum) VALUES (?,?,?,?)",
                       Guid.NewGuid().ToString(), strID, "P1", Now)
         SqlAusfuehren(strHaupt, "INSERT INTO staAppLizenzen (IDAppLizenzen, AppLizenznummer, Name, Ort, Lizenzkey, Registrierung, Freischaltung) VALUES (?,?,?,?,?,?,?)",

@@ -18,7 +18,6 @@ Public Class UpdateTests
         ' Server: A und seine erste Zeile geändert, A-Zeile 2 und Buch B samt Zeile entfernt, Buch N neu
         Dim dsServer As DataSet = PruefbuchDatenLesen()
         With dsServer.Tables("staPruefbuch")
-            ' nAktiv: PruefbuchSpeichern setzt True, MakeStart listet nur 0/NULL
             .Select("IDPruefbuch = '" & strIDA & "'")(0).ItemArray = {strIDA, 1, "Buch A2", "7", "", "urn:a", #1/1/2020#, #1/1/2025#, False, Now, "Server"}
             .Select("IDPruefbuch = '" & strIDB & "'")(0).Delete()
             .Rows.Add(Guid.NewGuid().ToString(), 1, "Buch N", "7", "", "urn:n", #1/1/2021#, #1/1/2026#, False, Now, "Server")
