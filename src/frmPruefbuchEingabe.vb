@@ -213,7 +213,7 @@ Public Class frmPruefbuchEingabe
             Catch exp As Exception
                 frmP.Dispose()
 
-                aktfrmHaupt.Enabled = False
+                aktfrmHaupt.Enabled = True
 
                 Me.Cursor = Cursors.Default
 
