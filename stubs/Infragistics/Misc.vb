@@ -70,6 +70,12 @@ Namespace Infragistics.Win.Misc
             Appearance = New Appearance
         End Sub
 
+        ' ClientArea folgt der Größe sofort, auch bei ausgesetztem Layout: verankerte Inhalte behalten ihre Abstände
+        Protected Overrides Sub OnSizeChanged(ByVal e As EventArgs)
+            MyBase.OnSizeChanged(e)
+            ClientArea.Size = ClientSize
+        End Sub
+
         Public Property Appearance As Appearance
             Get
                 Return aprAkt

@@ -22,8 +22,6 @@ Public Class PruefbuchTests
         strIDTiefbau = PruefbuchSpeichern("Prüfbuch Tiefbau", "urn:tiefbau", "", #1/1/2021#,
                                           {"3", "1", "1", "", "Asphalt", "Dicke messen"}, {"3", "2", "1", "", "Kies", "Körnung prüfen"})
         ZPruefbuchSpeichern("Zusatz Brücken", {"1", "1", "1", "Lager", "Lager prüfen", "jährlich"}, {"1", "1", "2", "Fuge", "Fuge reinigen", ""})
-        ' PruefbuchSpeichern legt nAktiv = True ab; MakeStart lädt nur Bücher mit nAktiv leer oder 0
-        SqlAusfuehren(Path.Combine(strSYSDBPfad, "RENBEDORPruef7.fgd"), "UPDATE staPruefbuch SET nAktiv = 0")
         MakeStart()
         Assert.Equal(2, dtPruefbuch.Rows.Count)
         Return frmH
