@@ -42,7 +42,7 @@ Public Class frmOPTKonfiguration
             txtSYSProxyPassword2.Text = txtSYSProxyPassword.Text
             txtSYSProxyDomain.Text = strSYSProxyDomain
             ' Must run after DropDownFill; the value has to match an intAuthType in the list.
-            cmbAuthentifizierungstyp.SelectedValue = strSYSProxyAuthType
+            cmbAuthentifizierungstyp.SelectedValue = CInt(strSYSProxyAuthType)
 
         Catch Exc As ArgumentException
         Catch Exc As Exception
@@ -65,7 +65,7 @@ Public Class frmOPTKonfiguration
       '============================================================
       'TABELLE TypProxyAuthType instanzieren und füllen
       dsSource.Tables.Add("tabAuthType")
-      dsSource.Tables("tabAuthType").Columns.Add("intAuthType", Type.GetType("System.Int64"))
+      dsSource.Tables("tabAuthType").Columns.Add("intAuthType", Type.GetType("System.Int32"))
       dsSource.Tables("tabAuthType").Columns.Add("strAuthType", Type.GetType("System.String"))
       'create Datarow
       drSource = dsSource.Tables("tabAuthType").NewRow()
