@@ -245,6 +245,7 @@ Public Class frmProjektAssistent
             strMeldung += "Es wurde ein gültiges Prüfbuch in den Daten gefunden." + vbNewLine
             strMeldung += "Es wurde das gültige Prüfbuch " & strPruefbuchBezeichnung & " zugeordnet." + vbNewLine
 
+            txtTab1Meldung.Text = strMeldung
             MakeDatenComplete(strIDPruefbuch)
 
             Me.Refresh()
@@ -263,8 +264,6 @@ Public Class frmProjektAssistent
 
 
         End If
-
-        txtTab1Meldung.Text = strMeldung
 
 
     End Sub

@@ -572,6 +572,7 @@ Public Class frmProjektAssistentChange
                 ' are present.
                 If IsNothing(aktProjektDetail.dtDatenExport) = False Then
                     If IsNothing(aktProjektDetail.dtDatenPruefbuch) = False Then
+                        DatenloeschenProjekteDatenExport(myConnUserData)
                         DatenschreibenProjektDaten(myConnUserData)
                     End If
                 End If

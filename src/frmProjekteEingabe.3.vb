@@ -74,6 +74,9 @@ Partial Public Class frmProjekteEingabe
             .Item("ZWert").Hidden = True
 
             .Item("bolZWert").Hidden = True
+            .Item("Status").Hidden = True
+            .Item("Importiert").Hidden = True
+            .Item("Validieren").Hidden = True
 
 
             If bolHasHG = True Then
@@ -486,6 +489,154 @@ Partial Public Class frmProjekteEingabe
 
         dsPrintTabelleConfig.Tables("tabPrintConfig").AcceptChanges()
 
+    End Sub
+
+    ''' <summary>
+    ''' Liest den Projektkopf (staProjekt) in die Steuerelemente, die Datenschreiben wieder schreibt, dazu
+    ''' die Prüfbuch-Bezeichnung, die Änderung und die Zusatz-Prüfbücher für cmSIDPruefbuchZ.
+    ''' </summary>
+    Private Sub Datenlesen()
+        Dim strSql As String
+        strSql = "SELECT IDProjekt, IDPruefbuch, IDPruefbuchZ, Projektkennung, Projektdaten, Beschreibung, ONLVDaten, ONLVNamespaceUri, ONLVSchema, Erstelldatum, Aenderung, AenderungVon"
+        strSql = strSql & " FROM staProjekte"
+        strSql = strSql & " WHERE IDProjekt=?"
+        TabelleFuellen(dsProjekt, "staProjekt", strSql, myConnUserData, strIDProjekt)
+
+        ' Ohne Projektzeile wirft Rows(0); timStart_Tick zeigt die Meldung
+        Dim dr As DataRow = dsProjekt.Tables("staProjekt").Rows(0)
+        For Each aktSteuerelement As Control In frmProjekteEingabe_Fill_Panel.ClientArea.Controls
+            DatenlesenControl(aktSteuerelement, dr)
+        Next
+        ' Datenschreiben schreibt Datei und Schema unverändert zurück
+        strXMLONLVDatenBase64 = dr("ONLVDaten").ToString
+        strXMLONLVSchemaBase64 = dr("ONLVSchema").ToString
+        lblAenderung.Text = dr("Aenderung").ToString
+        lblAenderungVon.Text = dr("AenderungVon").ToString
+
+        TabelleFuellen(dsProjekt, "staPruefbuch", "SELECT Bezeichnung FROM staPruefbuch WHERE IDPruefbuch=?", myConnData, txtIDPruefbuch.Text)
+        If dsProjekt.Tables("staPruefbuch").Rows.Count > 0 Then txsPruefbuch.Text = dsProjekt.Tables("staPruefbuch").Rows(0)("Bezeichnung").ToString
+
+        TabelleFuellen(dsProjektZDaten, "staPruefbuchZ", "SELECT IDPruefbuchZ, Bezeichnung FROM staPruefbuchZ ORDER BY Bezeichnung", myConnUserData)
+        cmSIDPruefbuchZ.DisplayMember = "Bezeichnung"
+        cmSIDPruefbuchZ.ValueMember = "IDPruefbuchZ"
+        cmSIDPruefbuchZ.DataSource = dsProjektZDaten.Tables("staPruefbuchZ")
+        cmSIDPruefbuchZ.Value = dr("IDPruefbuchZ")
+    End Sub
+
+    ''' <summary>
+    ''' Gegenstück zu DatenschreibenControl: "txt" und der Spaltenname; Panels und Tabs rekursiv.
+    ''' </summary>
+    Private Sub DatenlesenControl(ByRef aktSteuerelement As Control, ByRef drAkt As DataRow)
+        Dim strName As String = aktSteuerelement.Name
+        If strName.StartsWith("txt") Then
+            aktSteuerelement.Text = drAkt.Item(strName.Substring(3)).ToString
+        ElseIf strName.StartsWith("pan") OrElse strName.StartsWith("tab") Then
+            For Each aktPan As Control In aktSteuerelement.Controls
+                DatenlesenControl(aktPan, drAkt)
+            Next
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Liest die Positionen des Projekts. LG, ULG und Pos werden zweistellig wie im Prüfbuch; dazu kommen
+    ''' die Spalten nur im Speicher: Status ("Neu", "Bearbeitet", "Gelöscht" für
+    ''' DatenschreibenProjektDaten, geladen ""), ZWert und bolZWert (Zusatzzeilen).
+    ''' </summary>
+    Private Sub DatenlesenProjektDaten()
+        Dim strSql As String
+        strSql = "SELECT IDProjektDaten, IDProjekt, HG, HGBezeichnung, OG, OGBezeichnung, LG, ULG, Pos, FPos, LGULFPos, Bezeichnung, Herkunftskennzeichen, Einheit, Normalposition, Leistungsteil, LVMenge, Zeile, Pruefgut, Pruefart, Kurzbeschreibung, Beschreibung, Haeufigkeit, Veranlassung, Durchführung, Kostentragung, Grundlagen, Hilfsmittel, Dokumentation, Bemerkung, Importiert, Validieren, Aenderung, AenderungVon"
+        strSql = strSql & " FROM staProjekteDaten"
+        strSql = strSql & " WHERE IDProjekt=?"
+        strSql = strSql & " ORDER BY LG, ULG, Pos, Zeile, LGULFPos"
+        TabelleFuellen(dsProjektDaten, "staProjekteDaten", strSql, myConnUserData, strIDProjekt)
+
+        With dsProjektDaten.Tables("staProjekteDaten")
+            .Columns.Add("ZWert", GetType(String))
+            .Columns.Add("bolZWert", GetType(Boolean))
+            .Columns.Add("Status", GetType(String))
+            For Each drP As DataRow In .Rows
+                drP("LG") = Zweistellig(drP("LG"))
+                drP("ULG") = Zweistellig(drP("ULG"))
+                drP("Pos") = Zweistellig(drP("Pos"))
+                drP("FPos") = drP("FPos").ToString
+                drP("ZWert") = ""
+                drP("bolZWert") = False
+                drP("Status") = ""
+            Next
+        End With
+
+        DatenlesenProjektZDaten()
+    End Sub
+
+    ''' <summary>
+    ''' Liest die Zeilen des gewählten Zusatz-Prüfbuchs und fügt je Zeile und passender Position (LG, ULG,
+    ''' Pos, FPos wie beim Import) eine Zusatzzeile mit ihren Prüfdaten, ZWert und bolZWert an. Zusatzzeilen
+    ''' werden nicht gespeichert.
+    ''' </summary>
+    Private Sub DatenlesenProjektZDaten()
+        Dim dtDaten As DataTable = dsProjektDaten.Tables("staProjekteDaten")
+        For Each drP As DataRow In dtDaten.Select("bolZWert = True")
+            dtDaten.Rows.Remove(drP)
+        Next
+        If dsProjektZDaten.Tables.Contains("staPruefbuchZDaten") Then dsProjektZDaten.Tables("staPruefbuchZDaten").Clear()
+
+        Dim strSpalten() As String = {"Zeile", "Pruefgut", "Pruefart", "Kurzbeschreibung", "Beschreibung", "Haeufigkeit", "Veranlassung", "Durchführung", "Kostentragung", "Grundlagen", "Hilfsmittel", "Dokumentation", "Bemerkung", "ZWert"}
+        Dim strSql As String = "SELECT LG, ULG, Pos, FPos, " & String.Join(", ", strSpalten) & " FROM staPruefbuchZDaten WHERE IDPruefbuchZ=? ORDER BY LG, ULG, Pos, FPos, Zeile"
+        Dim aktConn As New OleDbConnection(strConnectionUserRead)
+        Try
+            aktConn.Open()
+            TabelleFuellen(dsProjektZDaten, "staPruefbuchZDaten", strSql, aktConn, cmSIDPruefbuchZ.Value)
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+        aktConn.Dispose()
+
+        For Each drZ As DataRow In dsProjektZDaten.Tables("staPruefbuchZDaten").Rows
+            Dim strFilter As String = "bolZWert = False AND LG='" & Zweistellig(drZ("LG")) & "' AND ULG='" & Zweistellig(drZ("ULG")) & "' AND Pos='" & Zweistellig(drZ("Pos")) & "'"
+            If drZ("FPos").ToString <> "" Then strFilter &= " AND FPos='" & drZ("FPos").ToString.Replace("'", "''") & "'"
+            ' Eine Zusatzzeile je Position, nicht je Prüfzeile der Position
+            Dim lstPositionen As New List(Of String)
+            For Each drP As DataRow In dtDaten.Select(strFilter, "Zeile")
+                Dim strPosition As String = drP("HG").ToString & "|" & drP("OG").ToString & "|" & drP("FPos").ToString
+                If Not lstPositionen.Contains(strPosition) Then
+                    lstPositionen.Add(strPosition)
+                    Dim drNeu As DataRow = dtDaten.NewRow
+                    drNeu.ItemArray = drP.ItemArray
+                    For Each strSpalte As String In strSpalten
+                        drNeu(strSpalte) = drZ(strSpalte)
+                    Next
+                    drNeu("IDProjektDaten") = Guid.NewGuid.ToString
+                    drNeu("bolZWert") = True
+                    dtDaten.Rows.Add(drNeu)
+                End If
+            Next
+        Next
+        dtDaten.AcceptChanges()
+    End Sub
+
+    ' Zweistellig wie die Prüfbuchzeilen: "5" wird "05", leer bleibt leer
+    Private Shared Function Zweistellig(ByVal objWert As Object) As String
+        Return If(objWert.ToString = "", "", Strings.Right("00" & objWert.ToString, 2))
+    End Function
+
+    ''' <summary>
+    ''' Füllt die Tabelle strTabelle von dsAkt (legt sie an) mit strSql; arrWerte für die "?".
+    ''' </summary>
+    Private Sub TabelleFuellen(ByVal dsAkt As DataSet, ByVal strTabelle As String, ByVal strSql As String, ByVal aktConn As OleDbConnection, ParamArray arrWerte() As Object)
+        Dim dbcommand As New OleDbCommand(strSql, aktConn)
+        For Each objWert As Object In arrWerte
+            dbcommand.Parameters.AddWithValue("@Wert", If(objWert, ""))
+        Next
+        Dim daData As New OleDbDataAdapter(dbcommand)
+        Try
+            If Not dsAkt.Tables.Contains(strTabelle) Then dsAkt.Tables.Add(strTabelle)
+            daData.Fill(dsAkt, strTabelle)
+        Catch exp As Exception
+            MsgBox(exp.Message)
+        Finally
+            daData.Dispose()
+            dbcommand.Dispose()
+        End Try
     End Sub
 
     ''' <summary>

@@ -151,7 +151,7 @@ Partial Public Class frmProjekteEingabe
             For Each drAkt In dsProjektDaten.Tables("staProjekteDaten").Rows
                 Select Case drAkt.Item("Status").ToString
                     Case "Neu"
-                        strSQL = "SELECT IDProjektDaten, IDProjekt, HG, HGBezeichnung, OG, OGBezeichnung, LG, ULG, Pos, FPos, LGULFPos, Bezeichnung, Herkunftskennzeichen, Einheit, Normalposition, Leistungsteil, LVMenge, Zeile, Pruefgut, Pruefart, Kurzbeschreibung, Beschreibung, Haeufigkeit, Veranlassung, Durchführung, Kostentragung, Grundlagen, Hilfsmittel, Dokumentation, Bemerkung, Aenderung, AenderungVon"
+                        strSQL = "SELECT IDProjektDaten, IDProjekt, HG, HGBezeichnung, OG, OGBezeichnung, LG, ULG, Pos, FPos, LGULFPos, Bezeichnung, Herkunftskennzeichen, Einheit, Normalposition, Leistungsteil, LVMenge, Zeile, Pruefgut, Pruefart, Kurzbeschreibung, Beschreibung, Haeufigkeit, Veranlassung, Durchführung, Kostentragung, Grundlagen, Hilfsmittel, Dokumentation, Bemerkung, Importiert, Validieren, Aenderung, AenderungVon"
                         strSQL = strSQL & " FROM staProjekteDaten"
                         ' No row has an empty id, so this fill returns no rows. It only gives
                         ' dsAkt the table's columns for NewRow and gives the command builder a
@@ -214,7 +214,7 @@ Partial Public Class frmProjekteEingabe
                         myDBAdapter.Dispose()
                         dsAkt.Dispose()
                     Case "Bearbeitet"
-                        strSQL = "SELECT IDProjektDaten, IDProjekt, HG, HGBezeichnung, OG, OGBezeichnung, LG, ULG, Pos, FPos, LGULFPos, Bezeichnung, Herkunftskennzeichen, Einheit, Normalposition, Leistungsteil, LVMenge, Zeile, Pruefgut, Pruefart, Kurzbeschreibung, Beschreibung, Haeufigkeit, Veranlassung, Durchführung, Kostentragung, Grundlagen, Hilfsmittel, Dokumentation, Bemerkung, Aenderung, AenderungVon"
+                        strSQL = "SELECT IDProjektDaten, IDProjekt, HG, HGBezeichnung, OG, OGBezeichnung, LG, ULG, Pos, FPos, LGULFPos, Bezeichnung, Herkunftskennzeichen, Einheit, Normalposition, Leistungsteil, LVMenge, Zeile, Pruefgut, Pruefart, Kurzbeschreibung, Beschreibung, Haeufigkeit, Veranlassung, Durchführung, Kostentragung, Grundlagen, Hilfsmittel, Dokumentation, Bemerkung, Importiert, Validieren, Aenderung, AenderungVon"
                         strSQL = strSQL & " FROM staProjekteDaten"
                         strSQL = strSQL & " WHERE IDProjektDaten = ?"
                         dsAkt = New DataSet
@@ -300,6 +300,61 @@ Partial Public Class frmProjekteEingabe
         'Dieser Aufruf ist für den Windows Form-Designer erforderlich.
         InitializeComponent()
         Me.Icon = My.Resources.FSVPBIcon
+    End Sub
+
+    ''' <summary>
+    ''' Die ID des Projekts; der Öffnende setzt sie vor Show.
+    ''' </summary>
+    Public Property aktSTRIDProjekt() As String
+        Get
+            Return strIDProjekt
+        End Get
+        Set(value As String)
+            strIDProjekt = value
+        End Set
+    End Property
+
+    Private Sub MainUltraToolbarsManager_ToolClick(sender As Object, e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs) Handles MainUltraToolbarsManager.ToolClick
+        Select Case e.Tool.Key
+            Case "frmProjektEingabeMnuProjektSpeichern"
+                ' Kopf, dann die Positionen nach ihrem Status; ONLV-Datei und Schema bleiben wie gelesen
+                If Datenschreiben() Then
+                    Try
+                        myConnUserData = New OleDbConnection(strConnectionUserWrite)
+                        myConnUserData.Open()
+                        DatenschreibenProjektDaten()
+                        myConnUserData.Close()
+                        myConnUserData.Dispose()
+                    Catch ex As Exception
+                        MsgBox(ex.Message)
+                    End Try
+                    bolAktGeaendert = True
+                    MainUltraToolbarsManager.Tools("frmProjektEingabeMnuProjektSpeichern").SharedProps.Enabled = False
+                End If
+            Case "frmProjektEingabeMnuBeenden"
+                Me.Close()
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Nach dem Laden gilt jede Änderung als ungespeichert: "Speichern" wird frei, FormClosing fragt dann nach.
+    ''' </summary>
+    Private Sub ProjektGeaendert(sender As Object, e As EventArgs) Handles txtBeschreibung.ValueChanged, txtProjektkennung.TextChanged
+        If Not bolAufbau Then MainUltraToolbarsManager.Tools("frmProjektEingabeMnuProjektSpeichern").SharedProps.Enabled = True
+    End Sub
+
+    Private Sub cmSIDPruefbuchZ_ItemNotInList(sender As Object, e As Infragistics.Win.UltraWinEditors.ValidationErrorEventArgs) Handles cmSIDPruefbuchZ.ItemNotInList
+        ' Ein leerer Text (kein Zusatz-Prüfbuch) darf das Feld verlassen
+        If e.InvalidText = "" Then e.RetainFocus = False
+    End Sub
+
+    Private Sub cmSIDPruefbuchZ_ValueChanged(sender As Object, e As EventArgs) Handles cmSIDPruefbuchZ.ValueChanged
+        If bolAufbau Then Exit Sub
+        DatenlesenProjektZDaten()
+        ListfillProjektDaten()
+        MakeProjektDatenSelectionClear()
+        DatenUpdatePrintTabelleConfig()
+        ProjektGeaendert(sender, e)
     End Sub
 
     ''' <summary>

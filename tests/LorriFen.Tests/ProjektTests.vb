@@ -1,0 +1,207 @@
+Imports System.Reflection
+Imports System.Xml
+
+''' <summary>
+''' J6, J7, J8, J18: Import einer ONLV-Datei, Projektliste, Projekt bearbeiten, Prüfbuch tauschen. Zwei
+''' Prüfbücher im Namespace der Testdateien (Daten/): "Prüfbuch 2022" (neuer, vom Import gewählt) und
+''' "Prüfbuch 2020".
+''' </summary>
+Public Class ProjektTests
+
+    Private strIDAlt, strIDNeu As String
+
+    <Fact>
+    Public Sub ImportPrueftVersionNamespaceUndSchemaUndSpeichertDieVerbundenenZeilen()
+        Dim frmH As frmHaupt = Starten()
+        Dim strText As String = File.ReadAllText(Daten("lg.onlv"))
+        Assert.Contains("Vorversion des Prüfbuches", Meldung(strText.Replace(">7<", ">6<")))
+        Assert.Contains("nicht dem Anwendungsbereich", Meldung(strText.Replace("urn:test:a2063", "urn:test:anders")))
+        Assert.Contains("Validierung gegen das Prüfbuch-Schema war NICHT erfolgreich", Meldung(strText.Replace(">120<", ">viel<")))
+
+        Dim strID As String = Importieren()
+        With GetProjekt(strID)
+            Assert.Equal("T1 Brücke Au", .Projektkennung)
+            Assert.Equal(strIDNeu, .IDPruefbuch)
+            Assert.Equal(strText, .ONLVDatenText)
+            Assert.Equal({"010102A Aushub Kl. 3 Boden", "010101 Humus abtragen Humus"}, Zeilen(.dtDatenProjekt))
+        End With
+        frmH.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ImportLiestDieGliederungMitUndOhneHGOGInDieListe()
+        Assert.Equal({"|||01||Erdarbeiten||", "|||0101||Aushub||", "|||010101||Humus abtragen|m2|120", "|||010102|A|Aushub Kl. 3|m3|40", "|||010102|B|Aushub Kl. 5|m3|8"}, Liste("lg.onlv", False))
+        ' OG 02 gehört zu einer anderen LB und fehlt
+        Assert.Equal({"101|Straße|Unterbau|01||Erdarbeiten||", "101|Straße|Unterbau|0101||Aushub||", "101|Straße|Unterbau|010101||Humus abtragen|m2|120"}, Liste("hg.onlv", True))
+    End Sub
+
+    <Fact>
+    Public Sub ProjektOeffnenFilternAendernSpeichernUndWiederOeffnen()
+        Dim frmH As frmHaupt = Starten()
+        Dim strID As String = Importieren()
+        Dim frmL As frmProjekteListe = ListeOeffnen(frmH, strID)
+        Dim frmPE As frmProjekteEingabe = ProjektOeffnen(frmH, frmL)
+        Assert.Equal("ProjektEingabe", frmH.MainUltraToolbarsManager.Ribbon.SelectedTab.Key)
+        Assert.Equal("Prüfbuch 2022", frmPE.txsPruefbuch.Text)
+        Assert.Equal(2, frmPE.dgProjektDaten.Rows.Count)
+
+        frmPE.dgProjektDaten.Controls.Find("txtFilterPruefgut", True)(0).Text = "Boden"
+        Assert.Equal("Datensätze: 1", frmPE.lblDatensaetze.Text)
+        Dim strDetail As String = ""
+        DialogBeantworten(Of frmProjekteDatenEingabe)(Sub(f)
+                                                          strDetail = f.txtLG.Text & f.txtULG.Text & f.txtPos.Text & f.txtFPos.Text & " " & f.txtKurzbeschreibung.Text
+                                                          f.butBeenden.PerformClick()
+                                                      End Sub)
+        frmPE.tabGesamt.SelectedTab = frmPE.tabGesamt.Tabs("Ergebnis")
+        Dim aktRow = frmPE.dgProjektDaten.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).First(Function(r) Not r.IsFilteredOut)
+        frmPE.dgProjektDaten.Selected.Rows.Add(aktRow)
+        CType(frmPE.Controls.Find("butEditProjektDaten", True)(0), Button).PerformClick()
+        Assert.Equal("010102A Verdichtung", strDetail)
+
+        ' Laden zählt nicht als Änderung; Bezeichnung und Beschreibung schon
+        Dim toolSpeichern = frmPE.MainUltraToolbarsManager.Tools("frmProjektEingabeMnuProjektSpeichern").SharedProps
+        Assert.False(toolSpeichern.Enabled)
+        frmPE.txtProjektkennung.Text = "Brücke Au, Los 2"
+        frmPE.txtBeschreibung.Text = "Nachtrag"
+        Assert.True(toolSpeichern.Enabled)
+        ' Eine bearbeitete Zeile (Status) schreibt DatenschreibenProjektDaten zurück
+        Dim dsDaten As DataSet = GetType(frmProjekteEingabe).GetField("dsProjektDaten", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frmPE)
+        With dsDaten.Tables("staProjekteDaten").Select("Pruefgut='Humus'")(0)
+            .Item("Bemerkung") = "geprüft"
+            .Item("Status") = "Bearbeitet"
+        End With
+        Klicken(frmH, "frmProjektEingabeMnuProjektSpeichern")
+        Assert.False(toolSpeichern.Enabled)
+        Klicken(frmH, "frmProjektEingabeMnuBeenden")
+        Assert.True(Warten(Function() frmPE.IsDisposed))
+        Assert.Equal("Brücke Au, Los 2", frmL.dgProjekte.Selected.Rows(0).Cells("Projektkennung").Text)
+        Assert.Equal("ProjekteListe", frmH.MainUltraToolbarsManager.Ribbon.SelectedTab.Key)
+
+        frmPE = ProjektOeffnen(frmH, frmL)
+        Assert.Equal("Brücke Au, Los 2", frmPE.txtProjektkennung.Text)
+        Assert.Equal("Nachtrag", frmPE.txtBeschreibung.Text)
+        Assert.Empty(lstMeldungen)
+        With GetProjekt(strID)
+            Assert.Equal(File.ReadAllText(Daten("lg.onlv")), .ONLVDatenText)
+            Assert.Equal("geprüft", .dtDatenProjekt.Select("Pruefgut='Humus'")(0)("Bemerkung"))
+        End With
+        frmH.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PruefbuchTauschenErsetztDiePositionen()
+        Dim frmH As frmHaupt = Starten()
+        Dim strID As String = Importieren()
+        Dim frmL As frmProjekteListe = ListeOeffnen(frmH, strID)
+        DialogBeantworten(Of frmProjektAssistentChange)(Sub(f)
+                                                            Dim cmbPruefbuch As Control = f.Controls.Find("cmbIDPruefbuch", True)(0)
+                                                            ' Ohne Fenstermanager kommt kein Activated, mit dem der Dialog liest
+                                                            GetType(Form).GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
+                                                            Assert.True(Warten(Function() cmbPruefbuch.Visible))
+                                                            CType(cmbPruefbuch, Infragistics.Win.UltraWinEditors.UltraComboEditor).Value = strIDAlt
+                                                            f.butWeiter.PerformClick()
+                                                        End Sub)
+        Klicken(frmH, "frmProjekteListeMnuProjektPruefbuchTauschen")
+        Assert.Equal("Prüfbuch 2020", frmL.dgProjekte.Selected.Rows(0).Cells("Pruefbuch").Text)
+        With GetProjekt(strID)
+            Assert.Equal(strIDAlt, .IDPruefbuch)
+            Assert.Equal({"010102 Aushub Kl. 3 Aushub", "010102 Aushub Kl. 5 Aushub"}, Zeilen(.dtDatenProjekt))
+        End With
+        frmH.Close()
+    End Sub
+
+    Private Shared Function Daten(ByVal strName As String) As String
+        Return Path.Combine(Path.GetDirectoryName(GetType(ProjektTests).Assembly.Location), "../../../Daten", strName)
+    End Function
+
+    ' Hauptfenster auf frischem Ordner mit beiden Prüfbüchern; der Lizenzassistent wird abgebrochen
+    Private Function Starten() As frmHaupt
+        NeuerDatenordner()
+        Dim strXsd As String = File.ReadAllText(Daten("onlv.xsd"))
+        strIDAlt = PruefbuchSpeichern("Prüfbuch 2020", "urn:test:a2063", strXsd, #1/1/2020#, {"01", "01", "02", "", "Aushub", "Böschung"})
+        strIDNeu = PruefbuchSpeichern("Prüfbuch 2022", "urn:test:a2063", strXsd, #1/1/2022#, {"01", "01", "01", "", "Humus", "Schichtdicke"}, {"01", "01", "02", "A", "Boden", "Verdichtung"}, {"01", "01", "03", "", "Fels", "fehlt im LV"})
+        ' MakeStart liest nur Prüfbücher mit nAktiv NULL oder 0
+        SqlAusfuehren(Path.Combine(strSYSDBPfad, "RENBEDORPruef7.fgd"), "UPDATE staPruefbuch SET nAktiv=0")
+        Dim bolAssistent As Boolean = False
+        DialogBeantworten(Of frmLizenzAssistent)(Sub(f)
+                                                      bolAssistent = True
+                                                      f.butTab1Abbruch.PerformClick()
+                                                  End Sub)
+        Dim frmH As New frmHaupt
+        frmH.Show()
+        Assert.True(Warten(Function() bolAssistent AndAlso frmH.Enabled))
+        Return frmH
+    End Function
+
+    ' Der Assistent prüft den Text wie eine gewählte Datei
+    Private Shared Function Pruefen(ByVal strText As String) As frmProjektAssistent
+        Dim frmPA As New frmProjektAssistent
+        frmPA.Show()
+        Application.DoEvents()
+        GetType(frmProjektAssistent).GetField("strXMLONLVDatenBase64", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frmPA, LoadTextToBase64(strText))
+        GetType(frmProjektAssistent).GetMethod("FindPruefbuch", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frmPA, Nothing)
+        Return frmPA
+    End Function
+
+    ' Meldung einer abgelehnten Datei; "Weiter" darf nicht erscheinen
+    Private Shared Function Meldung(ByVal strText As String) As String
+        Using frmPA As frmProjektAssistent = Pruefen(strText)
+            Assert.False(frmPA.butWeiter.Visible)
+            Return frmPA.txtTab1Meldung.Text
+        End Using
+    End Function
+
+    Private Shared Function Importieren() As String
+        Dim frmPA As frmProjektAssistent = Pruefen(File.ReadAllText(Daten("lg.onlv")))
+        frmPA.butWeiter.PerformClick()
+        Assert.True(frmPA.aktBOLGeaendert)
+        Return frmPA.aktSTRIDProjekt
+    End Function
+
+    ' LG ULG Pos FPos, Bezeichnung und Prüfgut der gespeicherten Zeilen
+    Private Shared Function Zeilen(ByVal dtDaten As DataTable) As String()
+        Return dtDaten.Select("", "Bezeichnung").Select(Function(r) String.Concat(r("LG"), r("ULG"), r("Pos"), r("FPos"), " ", r("Bezeichnung"), " ", r("Pruefgut"))).ToArray()
+    End Function
+
+    Private Shared Function Liste(ByVal strDatei As String, ByVal bolEntferntErwartet As Boolean) As String()
+        Dim xmlDokument As New XmlDocument
+        xmlDokument.Load(Daten(strDatei))
+        Dim dtListe As New DataTable
+        Dim bolEntfernt As Boolean = False
+        GetProjektLGULGPOS(xmlDokument, dtListe, bolEntfernt)
+        Assert.Equal(bolEntferntErwartet, bolEntfernt)
+        Return dtListe.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", {"HGOG", "HGUeberschrift", "OGUeberschrift", "LGULFPos", "FPos", "Bezeichnung", "Einheit", "LVMenge"}.Select(Function(s) r(s)))).ToArray()
+    End Function
+
+    ' Öffnet die Liste wie frmHaupt.openFormShow und wählt das Projekt
+    Private Shared Function ListeOeffnen(ByVal frmH As frmHaupt, ByVal strID As String) As frmProjekteListe
+        MakeStart()
+        Dim frmL As New frmProjekteListe With {.MdiParent = frmH, .WindowState = FormWindowState.Maximized}
+        frmL.Show()
+        Assert.True(Warten(Function() frmH.MainUltraToolbarsManager.Ribbon.SelectedTab?.Key = "ProjekteListe"))
+        frmL.BringActiveRowIntoView(strID)
+        Return frmL
+    End Function
+
+    Private Shared Function ProjektOeffnen(ByVal frmH As frmHaupt, ByVal frmL As frmProjekteListe) As frmProjekteEingabe
+        Klicken(frmH, "frmProjekteListeMnuProjektOeffnen")
+        Dim frmPE As frmProjekteEingabe = Nothing
+        Assert.True(Warten(Function()
+                               frmPE = TryCast(frmH.ActiveMdiChild, frmProjekteEingabe)
+                               Return frmPE IsNot Nothing AndAlso frmPE.dgProjektDaten.Rows.Count > 0 AndAlso frmH.Enabled
+                           End Function))
+        Return frmPE
+    End Function
+
+    ' Klickt das Menü-Element des Werkzeugs im Menüband des Hauptfensters
+    Private Shared Sub Klicken(ByVal frmH As frmHaupt, ByVal strTool As String)
+        Dim mnuTool As ToolStripItem = Nothing
+        Assert.True(Warten(Function()
+                               mnuTool = frmH.MainMenuStrip.Items.OfType(Of ToolStripMenuItem).SelectMany(Function(m) m.DropDownItems.Cast(Of ToolStripItem)).FirstOrDefault(Function(m) m.Name = strTool)
+                               Return mnuTool IsNot Nothing AndAlso mnuTool.Enabled
+                           End Function), strTool)
+        mnuTool.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+End Class
