@@ -39,6 +39,9 @@ Public Class ProjektTests
     Public Sub ProjektOeffnenFilternAendernSpeichernUndWiederOeffnen()
         Dim frmH As frmHaupt = Starten()
         Dim strID As String = Importieren()
+        Dim strUser As String = Path.Combine(strSYSDBUserPfad, "RENBEDORPruef7User.fgd")
+        SqlAusfuehren(strUser, "INSERT INTO staPruefbuchZ (IDPruefbuchZ, Bezeichnung) VALUES ('Z1', 'Winterdienst')")
+        SqlAusfuehren(strUser, "INSERT INTO staPruefbuchZDaten (IDPruefbuchZDaten, IDPruefbuchZ, LG, ULG, Pos, Pruefgut, ZWert) VALUES ('ZD1', 'Z1', '1', '1', '1', 'Frost', 'X')")
         Dim frmL As frmProjekteListe = ListeOeffnen(frmH, strID)
         Dim frmPE As frmProjekteEingabe = ProjektOeffnen(frmH, frmL)
         Assert.Equal("ProjektEingabe", frmH.MainUltraToolbarsManager.Ribbon.SelectedTab.Key)
@@ -64,6 +67,9 @@ Public Class ProjektTests
         frmPE.txtProjektkennung.Text = "Brücke Au, Los 2"
         frmPE.txtBeschreibung.Text = "Nachtrag"
         Assert.True(toolSpeichern.Enabled)
+        ' Zusatz-Prüfbuch: eine Zusatzzeile je passender Position, nur im Speicher
+        CType(frmPE.Controls.Find("cmSIDPruefbuchZ", True)(0), Infragistics.Win.UltraWinEditors.UltraComboEditor).Value = "Z1"
+        Assert.Equal({"Humus", "Frost", "Boden"}, frmPE.dgProjektDaten.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Select(Function(r) r.Cells("Pruefgut").Text))
         ' Eine bearbeitete Zeile (Status) schreibt DatenschreibenProjektDaten zurück
         Dim dsDaten As DataSet = GetType(frmProjekteEingabe).GetField("dsProjektDaten", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frmPE)
         With dsDaten.Tables("staProjekteDaten").Select("Pruefgut='Humus'")(0)
@@ -80,10 +86,13 @@ Public Class ProjektTests
         frmPE = ProjektOeffnen(frmH, frmL)
         Assert.Equal("Brücke Au, Los 2", frmPE.txtProjektkennung.Text)
         Assert.Equal("Nachtrag", frmPE.txtBeschreibung.Text)
+        Assert.Equal("Winterdienst", frmPE.Controls.Find("cmSIDPruefbuchZ", True)(0).Text)
+        Assert.Equal(3, frmPE.dgProjektDaten.Rows.Count)
         Assert.Empty(lstMeldungen)
         With GetProjekt(strID)
             Assert.Equal(File.ReadAllText(Daten("lg.onlv")), .ONLVDatenText)
             Assert.Equal("geprüft", .dtDatenProjekt.Select("Pruefgut='Humus'")(0)("Bemerkung"))
+            Assert.Equal(2, .dtDatenProjekt.Rows.Count)
         End With
         frmH.Close()
     End Sub
