@@ -71,6 +71,8 @@ Namespace Infragistics.Win.UltraWinGrid
                 aktBand.Columns.Clear()
                 strFilterStand = ""
                 If cmListe IsNot Nothing Then RemoveHandler cmListe.ListChanged, AddressOf Liste_ListChanged
+                ' Ein später erzeugtes Fenster baute die Spalten neu auf und verlöre ihre Einstellungen
+                If Not IsHandleCreated Then CreateHandle()
                 MyBase.DataSource = value
                 ' Neu aufgebaute Zeilen (Sortieren, neue Daten) werden wieder gefiltert
                 cmListe = If(value Is Nothing, Nothing, TryCast(BindingContext(value, DataMember), CurrencyManager))

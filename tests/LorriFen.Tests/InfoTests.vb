@@ -8,28 +8,12 @@ Public Class InfoTests
 
     ' Hauptfenster ohne Lizenz starten (Assistent abgebrochen): Info und RENBEDOR sind frei
     Public Sub New()
-        Dim bolAssistent As Boolean = False
         NeuerDatenordner()
-        DialogBeantworten(Of frmLizenzAssistent)(Sub(f)
-                                                      bolAssistent = True
-                                                      f.butTab1Abbruch.PerformClick()
-                                                  End Sub)
-        frmH = New frmHaupt
-        frmH.Show()
-        Assert.True(Warten(Function() bolAssistent AndAlso frmH.Enabled AndAlso MenuePunkte("mnuHelpInfo").Any()))
+        frmH = HauptfensterStarten()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        frmH.Close()
-    End Sub
-
-    ' Menüpunkte des Hauptmenüs mit dem Tool-Key als Namen (Items.Find durchsucht unter Mono keine Untermenüs)
-    Private Function MenuePunkte(ByVal strKey As String) As IEnumerable(Of ToolStripItem)
-        Return frmH.MainMenuStrip.Items.OfType(Of ToolStripMenuItem).SelectMany(Function(m) m.DropDownItems.Find(strKey, False))
-    End Function
-
-    Private Sub ToolKlicken(ByVal strKey As String)
-        MenuePunkte(strKey).Single().PerformClick()
+        HauptfensterSchliessen(frmH)
     End Sub
 
     <Fact>
@@ -39,7 +23,7 @@ Public Class InfoTests
                                           strText = f.lblVersion.Text & "|" & f.lblLizenz.Text
                                           f.butBeenden.PerformClick()
                                       End Sub)
-        ToolKlicken("mnuHelpInfo")
+        Klicken(frmH, "mnuHelpInfo")
         Assert.Equal("Version " & strSYSFSVPruefbuchVersion & "|", strText)
         ' wie LizenzDatenlesen sie aus der gespeicherten Lizenz setzt
         strSYSAppKunde = "Baufirma Muster"
@@ -48,7 +32,7 @@ Public Class InfoTests
                                           strText = f.lblLizenz.Text
                                           f.butBeenden.PerformClick()
                                       End Sub)
-        ToolKlicken("mnuHelpInfo")
+        Klicken(frmH, "mnuHelpInfo")
         Assert.Equal("Lizenziert für: Baufirma Muster, Graz", strText)
     End Sub
 
@@ -59,7 +43,7 @@ Public Class InfoTests
                                              strText = f.rtfLizenz.Text
                                              f.butBeenden.PerformClick()
                                          End Sub)
-        ToolKlicken("mnuHelpGlossar")
+        Klicken(frmH, "mnuHelpGlossar")
         Assert.StartsWith("Kurzbeschreibung Spaltenaufbau", strText)
         Assert.Contains("Prüfgut - was geprüft wird", strText)
     End Sub
@@ -70,9 +54,9 @@ Public Class InfoTests
         Dim strPath As String = Environment.GetEnvironmentVariable("PATH")
         Environment.SetEnvironmentVariable("PATH", Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(InfoTests).Assembly.Location), "../../../../../stubs")) & ":" & strPath)
         Environment.SetEnvironmentVariable("XDG_OPEN_LOG", strLog)
-        ToolKlicken("mnuHilfeHilfe")
+        Klicken(frmH, "mnuHilfeHilfe")
         Assert.True(Warten(Function() File.ReadAllLines(strLog).Length = 1))
-        ToolKlicken("mnuHilfeProblemmeldung senden")
+        Klicken(frmH, "mnuHilfeProblemmeldung senden")
         Assert.True(Warten(Function() File.ReadAllLines(strLog).Length = 2))
         Environment.SetEnvironmentVariable("PATH", strPath)
         Assert.Equal({"https://www.publisher.example/cms/getfile.aspx?P=\Web2016\LB-VI\Pruefbuch\Anleitung_Pruefbuch.pdf",

@@ -12,24 +12,12 @@ Public Class LizenzTests
         Return If(aktZeile.Wait(5000), aktZeile.Result, "")
     End Function
 
-    ' Menüeintrag eines Werkzeugs im Ribbon-Menü des Hauptfensters (Find sucht unter Mono nicht in Untermenüs)
-    Private Shared Function Werkzeug(ByVal frmH As frmHaupt, ByVal strKey As String) As ToolStripItem
-        Return frmH.MainMenuStrip.Items.OfType(Of ToolStripMenuItem).SelectMany(Function(m) m.DropDownItems.Cast(Of ToolStripItem)).FirstOrDefault(Function(i) i.Name = strKey)
-    End Function
-
     <Fact>
     Public Sub LizenzAusDemMenueBleibtUngueltig()
         NeuerDatenordner(False)
         Dim aktDienst As Process = DienstStarten()
         Try
-            Dim bolStart As Boolean
-            DialogBeantworten(Of frmLizenzAssistent)(Sub(f)
-                                                          bolStart = True
-                                                          f.butTab1Abbruch.PerformClick()
-                                                      End Sub)
-            Dim frmH As New frmHaupt
-            frmH.Show()
-            Assert.True(Warten(Function() bolStart AndAlso frmH.Enabled AndAlso Werkzeug(frmH, "mnuDatenLizenz") IsNot Nothing))
+            Dim frmH As frmHaupt = HauptfensterStarten()
             MeldungenLeeren()
             Dim bolLeerOhneMeldung As Boolean
             DialogBeantworten(Of frmLizenzAssistent)(Sub(f)

@@ -25,7 +25,7 @@ Public Class ProjektTests
             Assert.Equal(strText, .ONLVDatenText)
             Assert.Equal({"010102A Aushub Kl. 3 Boden", "010101 Humus abtragen Humus"}, Zeilen(.dtDatenProjekt))
         End With
-        frmH.Close()
+        HauptfensterSchliessen(frmH)
     End Sub
 
     <Fact>
@@ -94,7 +94,7 @@ Public Class ProjektTests
             Assert.Equal("geprüft", .dtDatenProjekt.Select("Pruefgut='Humus'")(0)("Bemerkung"))
             Assert.Equal(2, .dtDatenProjekt.Rows.Count)
         End With
-        frmH.Close()
+        HauptfensterSchliessen(frmH)
     End Sub
 
     <Fact>
@@ -116,7 +116,7 @@ Public Class ProjektTests
             Assert.Equal(strIDAlt, .IDPruefbuch)
             Assert.Equal({"010102 Aushub Kl. 3 Aushub", "010102 Aushub Kl. 5 Aushub"}, Zeilen(.dtDatenProjekt))
         End With
-        frmH.Close()
+        HauptfensterSchliessen(frmH)
     End Sub
 
     Private Shared Function Daten(ByVal strName As String) As String
@@ -129,17 +129,7 @@ Public Class ProjektTests
         Dim strXsd As String = File.ReadAllText(Daten("onlv.xsd"))
         strIDAlt = PruefbuchSpeichern("Prüfbuch 2020", "urn:test:a2063", strXsd, #1/1/2020#, {"01", "01", "02", "", "Aushub", "Böschung"})
         strIDNeu = PruefbuchSpeichern("Prüfbuch 2022", "urn:test:a2063", strXsd, #1/1/2022#, {"01", "01", "01", "", "Humus", "Schichtdicke"}, {"01", "01", "02", "A", "Boden", "Verdichtung"}, {"01", "01", "03", "", "Fels", "fehlt im LV"})
-        ' MakeStart liest nur Prüfbücher mit nAktiv NULL oder 0
-        SqlAusfuehren(Path.Combine(strSYSDBPfad, "RENBEDORPruef7.fgd"), "UPDATE staPruefbuch SET nAktiv=0")
-        Dim bolAssistent As Boolean = False
-        DialogBeantworten(Of frmLizenzAssistent)(Sub(f)
-                                                      bolAssistent = True
-                                                      f.butTab1Abbruch.PerformClick()
-                                                  End Sub)
-        Dim frmH As New frmHaupt
-        frmH.Show()
-        Assert.True(Warten(Function() bolAssistent AndAlso frmH.Enabled))
-        Return frmH
+        Return HauptfensterStarten()
     End Function
 
     ' Der Assistent prüft den Text wie eine gewählte Datei
@@ -201,16 +191,5 @@ Public Class ProjektTests
                            End Function))
         Return frmPE
     End Function
-
-    ' Klickt das Menü-Element des Werkzeugs im Menüband des Hauptfensters
-    Private Shared Sub Klicken(ByVal frmH As frmHaupt, ByVal strTool As String)
-        Dim mnuTool As ToolStripItem = Nothing
-        Assert.True(Warten(Function()
-                               mnuTool = frmH.MainMenuStrip.Items.OfType(Of ToolStripMenuItem).SelectMany(Function(m) m.DropDownItems.Cast(Of ToolStripItem)).FirstOrDefault(Function(m) m.Name = strTool)
-                               Return mnuTool IsNot Nothing AndAlso mnuTool.Enabled
-                           End Function), strTool)
-        mnuTool.PerformClick()
-        Application.DoEvents()
-    End Sub
 
 End Class

@@ -9,14 +9,7 @@ Public Class PruefbuchTests
     ' Hauptfenster auf frischem Ordner (Assistent abgebrochen), zwei Bücher und ein Zusatzbuch, MakeStart
     Private Function Hauptfenster() As frmHaupt
         NeuerDatenordner(False)
-        Dim bolAssistent As Boolean = False
-        DialogBeantworten(Of frmLizenzAssistent)(Sub(f)
-                                                      bolAssistent = True
-                                                      f.butTab1Abbruch.PerformClick()
-                                                  End Sub)
-        Dim frmH As New frmHaupt
-        frmH.Show()
-        Assert.True(Warten(Function() bolAssistent AndAlso frmH.Enabled))
+        Dim frmH As frmHaupt = HauptfensterStarten()
         strIDHochbau = PruefbuchSpeichern("Prüfbuch Hochbau", "urn:hochbau", "", #1/1/2020#,
                                           {"1", "1", "1", "", "Beton", "Festigkeit prüfen"}, {"1", "1", "2", "", "Stahl", "Korrosion prüfen"}, {"2", "1", "1", "", "Holz", "Feuchte messen"})
         strIDTiefbau = PruefbuchSpeichern("Prüfbuch Tiefbau", "urn:tiefbau", "", #1/1/2021#,
@@ -46,13 +39,6 @@ Public Class PruefbuchTests
         Return frm
     End Function
 
-    ' Klick auf das Werkzeug im Menü des Hauptfensters (Ribbon des aktiven Kindes)
-    Private Sub Klicken(ByVal frmH As frmHaupt, ByVal strKey As String)
-        Dim fnItem As Func(Of ToolStripItem) = Function() frmH.MainMenuStrip.Items.OfType(Of ToolStripMenuItem).SelectMany(Function(m) m.DropDownItems.Cast(Of ToolStripItem)).FirstOrDefault(Function(i) i.Name = strKey)
-        Assert.True(Warten(Function() fnItem() IsNot Nothing))
-        fnItem().PerformClick()
-    End Sub
-
     ' Zeile der Liste wählen, Öffnen im Menü; die geöffnete Ansicht
     Private Function Oeffnen(Of T As Form)(ByVal frmH As frmHaupt, ByVal frmL As frmPruefbuchListe, ByVal intZeile As Integer) As T
         frmL.dgPruefbuch.ActiveRow = frmL.dgPruefbuch.Rows(intZeile)
@@ -79,7 +65,7 @@ Public Class PruefbuchTests
         Assert.Equal(FormWindowState.Maximized, frmE.WindowState)
         Klicken(frmH, "frmPruefbuchEingabeMnuBeenden")
         Assert.True(Warten(Function() frmE.IsDisposed))
-        frmH.Close()
+        HauptfensterSchliessen(frmH)
     End Sub
 
     <Fact>
@@ -101,7 +87,7 @@ Public Class PruefbuchTests
         frmE.dgPruefbuchDaten.ActiveRow = frmE.dgPruefbuchDaten.Rows(1)
         butOeffnen.PerformClick()
         Assert.Equal("010102 Stahl: Beschreibung Korrosion prüfen", strDetail)
-        frmH.Close()
+        HauptfensterSchliessen(frmH)
     End Sub
 
     <Fact>
@@ -116,7 +102,7 @@ Public Class PruefbuchTests
         frmZ.dgPruefbuchDaten.Controls("txtFilterZWert").Text = "jähr"
         Assert.Equal("Datensätze: 1", frmZ.lblDatensaetze.Text)
         Assert.Equal({"Lager prüfen"}, Spalte(frmZ.dgPruefbuchDaten, "Kurzbeschreibung"))
-        frmH.Close()
+        HauptfensterSchliessen(frmH)
     End Sub
 
     <Fact>
@@ -133,7 +119,7 @@ Public Class PruefbuchTests
         Assert.True(Warten(Function() fnTab() = "PruefbuchEingabe"))
         frmE.Close()
         Assert.True(Warten(Function() fnTab() = "PruefbuchListe"))
-        frmH.Close()
+        HauptfensterSchliessen(frmH)
     End Sub
 
 End Class

@@ -3,20 +3,7 @@
 ''' </summary>
 Public Class StartTests
 
-    ''' <summary>Öffnet das Hauptfenster; der Lizenz-Assistent (keine Lizenz) wird abgebrochen.</summary>
-    Private Function HauptfensterStarten() As frmHaupt
-        Dim bolAssistent As Boolean = False
-        DialogBeantworten(Of frmLizenzAssistent)(Sub(f)
-                                                      bolAssistent = True
-                                                      f.butTab1Abbruch.PerformClick()
-                                                  End Sub)
-        Dim frmH As New frmHaupt
-        frmH.Show()
-        Assert.True(Warten(Function() bolAssistent AndAlso frmH.Enabled))
-        Return frmH
-    End Function
-
-    <Fact>
+        <Fact>
     Public Sub ErsterStartLegtDatenAnUndZeigtNurDieFreienRegisterkarten()
         Dim strOrdner As String = NeuerDatenordner(False)
         Dim frmH As frmHaupt = HauptfensterStarten()
@@ -33,7 +20,7 @@ Public Class StartTests
         End With
         Assert.Matches("^\d{8}$", strSYSMachineID)
         frmH.Bounds = New Rectangle(20, 30, 900, 600)
-        frmH.Close()
+        HauptfensterSchliessen(frmH)
         Assert.True(File.Exists(Path.Combine(strOrdner, "Settings.xml")))
 
         ' Zweiter Start: die Dateien bleiben (Proxy-Eintrag wird gelesen), die Fensterlage auch
@@ -41,7 +28,7 @@ Public Class StartTests
         frmH = HauptfensterStarten()
         Assert.Equal("proxy.test:3128", strSYSProxyServer)
         Assert.Equal(New Rectangle(20, 30, 900, 600), frmH.Bounds)
-        frmH.Close()
+        HauptfensterSchliessen(frmH)
     End Sub
 
     <Fact>

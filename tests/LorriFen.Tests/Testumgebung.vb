@@ -48,6 +48,10 @@ Public Module Testumgebung
         Global.LorriFen.My.MySettings.Default("LorriFen_RENBEDORPruefbuch") = "http://127.0.0.1:" & intPort & "/RENBEDORPruef7/RENBEDORPruef.asmx"
         Global.LorriFen.My.MySettings.Default("LorriFen_UpdateGetFile") = "http://127.0.0.1:" & intPort & "/RENBEDORPruef7/getit.aspx"
         aktDienst.StandardOutput.ReadLine()
+        ' Bleibt er nach einem Fehlschlag übrig, endet er mit dem Testlauf
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub()
+                                                            If Not aktDienst.HasExited Then aktDienst.Kill()
+                                                        End Sub
         Return aktDienst
     End Function
 
@@ -93,6 +97,52 @@ Public Module Testumgebung
                                           Next
                                       End Sub
         timMeldungen.Start()
+    End Sub
+
+    ''' <summary>Öffnet das Hauptfenster wie der Start; der Lizenz-Assistent (keine Lizenz) wird abgebrochen.</summary>
+    Public Function HauptfensterStarten() As frmHaupt
+        Dim bolAssistent As Boolean = False
+        DialogBeantworten(Of frmLizenzAssistent)(Sub(f)
+                                                      bolAssistent = True
+                                                      f.butTab1Abbruch.PerformClick()
+                                                  End Sub)
+        Dim frmH As New frmHaupt
+        frmH.Show()
+        Assert.True(Warten(Function() bolAssistent AndAlso frmH.Enabled AndAlso Werkzeug(frmH, "mnuDatenLizenz") IsNot Nothing))
+        Return frmH
+    End Function
+
+    ''' <summary>
+    ''' Schließt das Hauptfenster wie der Benutzer. Sein Application.Exit lässt unter Mono ein Beenden in der
+    ''' Nachrichtenschleife dieses Threads zurück; es wird hier (auch mehrfach) verbraucht, damit spätere Dialoge laufen.
+    ''' </summary>
+    Public Sub HauptfensterSchliessen(ByVal frmH As frmHaupt)
+        frmH.Close()
+        Dim timEnde As New Timer With {.Interval = 200}
+        AddHandler timEnde.Tick, Sub()
+                                     timEnde.Stop()
+                                     Application.ExitThread()
+                                 End Sub
+        Dim aktUhr As Stopwatch
+        Do
+            aktUhr = Stopwatch.StartNew()
+            timEnde.Start()
+            Application.Run(New ApplicationContext())
+            timEnde.Stop()
+        Loop While aktUhr.ElapsedMilliseconds < 150
+        timEnde.Dispose()
+    End Sub
+
+    ''' <summary>Menüeintrag eines Werkzeugs im Ribbon-Menü (Items.Find sucht unter Mono nicht in Untermenüs).</summary>
+    Public Function Werkzeug(ByVal frmH As Form, ByVal strKey As String) As ToolStripItem
+        Return frmH.MainMenuStrip.Items.OfType(Of ToolStripMenuItem).SelectMany(Function(m) m.DropDownItems.Cast(Of ToolStripItem)).FirstOrDefault(Function(i) i.Name = strKey)
+    End Function
+
+    ''' <summary>Klickt das Werkzeug, sobald es im Menü steht und frei ist (das Menü wird verzögert aufgebaut).</summary>
+    Public Sub Klicken(ByVal frmH As Form, ByVal strKey As String)
+        Assert.True(Warten(Function() Werkzeug(frmH, strKey) IsNot Nothing AndAlso Werkzeug(frmH, strKey).Enabled), strKey)
+        Werkzeug(frmH, strKey).PerformClick()
+        Application.DoEvents()
     End Sub
 
 End Module
