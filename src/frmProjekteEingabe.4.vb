@@ -331,9 +331,102 @@ Partial Public Class frmProjekteEingabe
                     bolAktGeaendert = True
                     MainUltraToolbarsManager.Tools("frmProjektEingabeMnuProjektSpeichern").SharedProps.Enabled = False
                 End If
+            Case "frmProjektEingabeMnuProjektDrucken", "frmProjektEingabeMnuProjektDruckenA3"
+                Me.Cursor = Cursors.WaitCursor
+                aktfrmHaupt.Cursor = Cursors.WaitCursor
+                makePrint(e.Tool.Key = "frmProjektEingabeMnuProjektDruckenA3")
+                Me.Cursor = Cursors.Default
+                aktfrmHaupt.Cursor = Cursors.Default
+            Case "frmProjektEingabeMnuProjektDruckenConfig"
+                Dim frmPK As New frmPrintKonfiguration
+                frmPK.StartPosition = FormStartPosition.CenterParent
+                frmPK.ShowInTaskbar = False
+                frmPK.ShowDialog()
+                ' Abgebrochen: die gespeicherte Konfiguration gilt wieder
+                If Not frmPK.aktBOLGeaendert Then
+                    PrintTabelleConfigDatenlesen()
+                    DatenUpdatePrintTabelleConfig()
+                End If
+                frmPK.Dispose()
+            Case "frmProjektEingabeMnuProjektExcelExport"
+                makeExcelExport()
             Case "frmProjektEingabeMnuBeenden"
                 Me.Close()
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' Druckvorschau der Positionen, die der Filter des Grids durchlässt: Einzelblatt oder Tabelle mit den
+    ''' Spalten der Druckkonfiguration. Speichern bleibt aus (Export nur über Excel Export).
+    ''' </summary>
+    Private Sub makePrint(ByVal bolTabelle As Boolean)
+        If dgProjektDaten.Rows.FilteredInRowCount = 0 Then Exit Sub
+        Dim frmP As New frmPrint
+        Try
+            frmP.aktBOLSpeichernErlaubt = False
+            frmP.aktBOLDruckenErlaubt = True
+            frmP.FormBorderStyle = Windows.Forms.FormBorderStyle.Sizable
+            frmP.ShowInTaskbar = False
+            frmP.StartPosition = FormStartPosition.CenterParent
+            aktfrmHaupt.Enabled = False
+            frmP.Cursor = Cursors.WaitCursor
+            frmP.Show(Me)
+            Application.DoEvents()
+
+            ' Kopie mit den Zeilen, die das Grid zeigt; die angebundene Tabelle bleibt unverändert
+            Dim dtabDruckdaten As DataTable = dsProjektDaten.Tables("staProjekteDaten").Clone()
+            For Each drv As Infragistics.Win.UltraWinGrid.UltraGridRow In dgProjektDaten.Rows
+                If Not drv.IsFilteredOut Then dtabDruckdaten.ImportRow(dsProjektDaten.Tables("staProjekteDaten").Select("IDProjektDaten='" & drv.Cells("IDProjektDaten").Value.ToString & "'")(0))
+            Next
+            dtabDruckdaten.AcceptChanges()
+
+            If bolTabelle Then
+                ' Die Felder der Druckkonfiguration mit den Breiten der Spalten im Grid; eine Kopie, da modPrint
+                ' die Nummernspalte anfügt
+                Dim dtBerichtFelder As DataTable = dsPrintTabelleConfig.Tables("tabPrintConfig").Copy()
+                dtBerichtFelder.Columns.Add("intBreite", GetType(Integer))
+                For Each drF As DataRow In dtBerichtFelder.Rows
+                    drF("intBreite") = dgProjektDaten.DisplayLayout.Bands(0).Columns(drF("strKey").ToString).Width
+                Next
+                Call MakeProjektPruefbuchReportTablle(txtProjektkennung.Text, txsPruefbuch.Text, dtabDruckdaten, dtBerichtFelder, Me, frmP, True)
+            Else
+                Call MakeProjektPruefbuchReport(txtProjektkennung.Text, txsPruefbuch.Text, dtabDruckdaten, Me, frmP)
+            End If
+        Catch exp As Exception
+            frmP.Dispose()
+            aktfrmHaupt.Enabled = True
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Excel Export (nur Premium): die Positionen, die das Grid zeigt, mit den Köpfen der sichtbaren
+    ''' Spalten in der Reihenfolge der Anzeige, in eine .xls-Datei, die der Benutzer wählt.
+    ''' </summary>
+    Private Sub makeExcelExport()
+        Using dlgSpeichern As New SaveFileDialog With {.Filter = "Excel-Datei (*.xls)|*.xls", .DefaultExt = "xls"}
+            If dlgSpeichern.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+
+            Dim lstSpalten As List(Of Infragistics.Win.UltraWinGrid.UltraGridColumn) = dgProjektDaten.DisplayLayout.Bands(0).Columns.Where(Function(c) Not c.Hidden).OrderBy(Function(c) c.Header.VisiblePosition).ToList()
+            Dim xlBuch As New C1.C1Excel.C1XLBook
+            Dim xlBlatt As C1.C1Excel.XLSheet = xlBuch.Sheets(0)
+            Dim intZeile As Integer = 0
+            For intSpalte As Integer = 0 To lstSpalten.Count - 1
+                xlBlatt(0, intSpalte).Value = lstSpalten(intSpalte).Header.Caption
+            Next
+            For Each drv As Infragistics.Win.UltraWinGrid.UltraGridRow In dgProjektDaten.Rows
+                If Not drv.IsFilteredOut Then
+                    intZeile = intZeile + 1
+                    For intSpalte As Integer = 0 To lstSpalten.Count - 1
+                        xlBlatt(intZeile, intSpalte).Value = drv.Cells(lstSpalten(intSpalte).Key).Value
+                    Next
+                End If
+            Next
+            Try
+                xlBuch.Save(dlgSpeichern.FileName)
+            Catch ex As Exception
+                MsgBox(ex.Message, vbCritical)
+            End Try
+        End Using
     End Sub
 
     ''' <summary>

@@ -20,7 +20,7 @@ Module modPrint
         Dim ass As System.Reflection.Assembly
         Dim document As XmlDocument
 
-        ass = System.Reflection.Assembly.LoadFrom(System.Windows.Forms.Application.ExecutablePath)
+        ass = System.Reflection.Assembly.GetExecutingAssembly()
         ' The name must match the embedded resource exactly. GetManifestResourceStream returns
         ' Nothing when it does not, and document.Load then fails.
         stream = ass.GetManifestResourceStream("LorriFen.renbedor1.xml")
@@ -145,7 +145,7 @@ Module modPrint
         Dim ass As System.Reflection.Assembly
         Dim document As XmlDocument
 
-        ass = System.Reflection.Assembly.LoadFrom(System.Windows.Forms.Application.ExecutablePath)
+        ass = System.Reflection.Assembly.GetExecutingAssembly()
         stream = ass.GetManifestResourceStream("LorriFen.renbedor3.xml")
 
         Dim dr As DataRow
@@ -362,7 +362,7 @@ Module modPrint
         Dim ass As System.Reflection.Assembly
         Dim document As XmlDocument
 
-        ass = System.Reflection.Assembly.LoadFrom(System.Windows.Forms.Application.ExecutablePath)
+        ass = System.Reflection.Assembly.GetExecutingAssembly()
         stream = ass.GetManifestResourceStream("LorriFen.renbedor4.xml")
 
         Dim dr As DataRow
