@@ -82,7 +82,6 @@ Public Class frmLokalWebUpdate
         If intCopyPgbGesamtValue < 5 Then strCopyPgbGesamtText = If(e.Cancelled, "Update abgebrochen", "Update beendet")
         intCopyPgbGesamtValue = 5
         Try
-            Directory.CreateDirectory(strSYSDirectoryProtokolle)
             File.WriteAllText(Path.Combine(strSYSDirectoryProtokolle, "Update_" & Format(Now, "yyyyMMdd_HHmmss") & ".txt"), strCopyTxtLogText)
         Catch ex As Exception
             strCopyTxtLogText = Now() & " Das Protokoll konnte nicht gespeichert werden: " & ex.Message & vbCrLf & strCopyTxtLogText

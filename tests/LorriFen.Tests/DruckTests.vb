@@ -37,10 +37,6 @@ Public Class DruckTests
         Return frmH.ActiveMdiChild
     End Function
 
-    Private Shared Function Daten(ByVal strName As String) As String
-        Return Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(DruckTests).Assembly.Location), "../../../Daten", strName))
-    End Function
-
     ' Beantwortet den nächsten Dateidialog wie der Benutzer: Unter Mono ist er ein "DialogForm"; Name ins
     ' Namensfeld, dann die Schaltfläche Öffnen/Speichern (AcceptButton)
     Private Shared Sub DateiDialogBeantworten(ByVal strDatei As String)

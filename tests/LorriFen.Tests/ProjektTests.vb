@@ -119,10 +119,6 @@ Public Class ProjektTests
         HauptfensterSchliessen(frmH)
     End Sub
 
-    Private Shared Function Daten(ByVal strName As String) As String
-        Return Path.Combine(Path.GetDirectoryName(GetType(ProjektTests).Assembly.Location), "../../../Daten", strName)
-    End Function
-
     ' Hauptfenster auf frischem Ordner mit beiden Prüfbüchern; der Lizenzassistent wird abgebrochen
     Private Function Starten() As frmHaupt
         NeuerDatenordner()

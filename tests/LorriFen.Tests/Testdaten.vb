@@ -35,4 +35,9 @@ Public Module Testdaten
         Return strID
     End Function
 
+    ''' <summary>Pfad einer Testdatei aus tests/LorriFen.Tests/Daten.</summary>
+    Public Function Daten(ByVal strName As String) As String
+        Return Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(Testdaten).Assembly.Location), "../../../Daten", strName))
+    End Function
+
 End Module
