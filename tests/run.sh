@@ -6,4 +6,5 @@ dotnet build stubs/RENBEDORPruefService/RENBEDORPruefService.vbproj -nologo -v q
 dotnet build tests/LorriFen.Tests/LorriFen.Tests.vbproj -nologo -v q -clp:ErrorsOnly
 RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 export MONO_IOMAP=all
-xvfb-run -a -s "-screen 0 1280x1024x24" mono "$RUNNER" tests/LorriFen.Tests/bin/Debug/net48/LorriFen.Tests.dll -noshadow -parallel none -xml tests/TestResults.xml "$@"
+# Eigenes HOME: Monos gemerkte Dateidialog-Einstellungen (~/.mono) des Benutzers gelten nicht im Testlauf
+HOME=$(mktemp -d) xvfb-run -a -s "-screen 0 1280x1024x24" mono "$RUNNER" tests/LorriFen.Tests/bin/Debug/net48/LorriFen.Tests.dll -noshadow -parallel none -xml tests/TestResults.xml "$@"
