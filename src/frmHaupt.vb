@@ -653,6 +653,8 @@ Public Class frmHaupt
 
     Private Sub frmHaupt_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Try
+            ' Ein MDI-Kind mit ungespeicherten Änderungen hat das Schließen abgebrochen
+            If e.Cancel Then Exit Sub
             Call SetFormStart()
             If e.CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
             Application.ExitThread()

@@ -486,6 +486,9 @@ Partial Public Class frmProjekteEingabe
     Private Sub frmProjekteEingabe_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' An enabled save tool is what marks unsaved changes. Answering Yes cancels the close so
         ' the user can still save. Answering No closes without saving.
+        ' Application.Exit asks again after the main window has already closed this window; under Mono a
+        ' second question would swallow the end of the program.
+        If e.CloseReason = CloseReason.ApplicationExitCall Then Exit Sub
         If MainUltraToolbarsManager.Tools("frmProjektEingabeMnuProjektSpeichern").SharedProps.Enabled = True Then
             If MsgBox("Sie haben Änderungen an dem Datensatz vorgenommen, wollen Sie diese speichern?", vbQuestion + vbYesNo) = vbYes Then
                 e.Cancel = True

@@ -98,6 +98,48 @@ Public Class ProjektTests
     End Sub
 
     <Fact>
+    Public Sub HauptfensterSchliessenMitUngespeichertemProjekt()
+        Dim frmH As frmHaupt = Starten()
+        Dim strID As String = Importieren()
+        Dim frmPE As frmProjekteEingabe = ProjektOeffnen(frmH, ListeOeffnen(frmH, strID))
+        ' Ja: das Schließen wird abgebrochen, Speichern speichert weiterhin
+        frmPE.txtProjektkennung.Text = "Brücke Au, Los 3"
+        aktMeldungAntwort = DialogResult.Yes
+        frmH.Close()
+        Assert.Single(lstMeldungen)
+        Assert.False(frmH.IsDisposed OrElse frmPE.IsDisposed)
+        Klicken(frmH, "frmProjektEingabeMnuProjektSpeichern")
+        Assert.Equal("Brücke Au, Los 3", GetProjekt(strID).Projektkennung)
+        ' Nein: eine Frage, dann endet die Nachrichtenschleife des Hauptfensters (wie im Start) ohne Speichern
+        frmPE.txtProjektkennung.Text = "verworfen"
+        MeldungenLeeren()
+        aktMeldungAntwort = DialogResult.No
+        Dim aktKontext As New ApplicationContext(frmH)
+        Dim timSchliessen As New Timer With {.Interval = 100}
+        AddHandler timSchliessen.Tick, Sub()
+                                           timSchliessen.Stop()
+                                           frmH.Close()
+                                       End Sub
+        ' Bleibt die Schleife hängen, beendet sie dieser Zeitgeber (ohne Hauptfenster erreicht ihn das Beenden)
+        Dim timHaengt As New Timer With {.Interval = 5000}
+        AddHandler timHaengt.Tick, Sub()
+                                       timHaengt.Stop()
+                                       aktKontext.MainForm = Nothing
+                                       aktKontext.ExitThread()
+                                   End Sub
+        Dim aktUhr As Stopwatch = Stopwatch.StartNew()
+        timSchliessen.Start()
+        timHaengt.Start()
+        Application.Run(aktKontext)
+        timHaengt.Dispose()
+        Assert.True(aktUhr.ElapsedMilliseconds < 4000)
+        Assert.Single(lstMeldungen)
+        Assert.True(frmPE.IsDisposed)
+        Assert.Equal("Brücke Au, Los 3", GetProjekt(strID).Projektkennung)
+        HauptfensterSchliessen(frmH)
+    End Sub
+
+    <Fact>
     Public Sub PruefbuchTauschenErsetztDiePositionen()
         Dim frmH As frmHaupt = Starten()
         Dim strID As String = Importieren()
