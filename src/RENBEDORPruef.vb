@@ -37,7 +37,7 @@ Public Class RENBEDORPruefbuch
 
             If strSYSProxyServer <> "" Then
             If InStr(LCase(strSYSProxyServer), "https://") = 0 Then
-                strSYSProxyServer = Replace(strSYSProxyServer, "http://", "")
+                strSYSProxyServer = Replace(strSYSProxyServer, "http://", "", , , CompareMethod.Text)
                 strSYSProxyServer = "http://" & strSYSProxyServer
             End If
 

@@ -91,9 +91,8 @@ Public Class clsXMLXSDValidieren
     Private Sub writertbox(ByVal instr As String)
         Dim sbmeld As StringBuilder = New StringBuilder()
         sbmeld.Append(c_Meldung)
-        ' hh is the 12-hour clock and there is no AM/PM designator, so a time of 14:05:09 is
-        ' written as 02:05:09.
-        sbmeld.Append(Now().ToString("dd.MM.yyyy hh:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & " " & instr & vbNewLine)
+        ' HH is the 24-hour clock, so a time of 14:05:09 is written as 14:05:09.
+        sbmeld.Append(Now().ToString("dd.MM.yyyy HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & " " & instr & vbNewLine)
         c_Meldung = sbmeld.ToString
     End Sub
 
@@ -106,10 +105,13 @@ Public Class clsXMLXSDValidieren
 
         c_InOrdnung = True
         ' Validation happens only while reading, so this empty loop is what drives it. Malformed
-        ' XML throws from Read instead of raising the callback.
-        While intxtreader.Read()
-        End While
-        intxtreader.Close()
+        ' XML throws from Read instead of raising the callback; the file is closed either way.
+        Try
+            While intxtreader.Read()
+            End While
+        Finally
+            intxtreader.Close()
+        End Try
         validateXMLFilepath = c_InOrdnung
     End Function
 
@@ -169,7 +171,7 @@ EndFkt:
             Dim firstschema As System.Xml.Schema.XmlSchema = System.Xml.Schema.XmlSchema.Read(reader, New System.Xml.Schema.ValidationEventHandler(AddressOf ValidationCallBack))
             firstschema.Compile(New System.Xml.Schema.ValidationEventHandler(AddressOf ValidationCallBack))
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
         End Try
         validateXSDFilepath = c_InOrdnung
     End Function

@@ -35,7 +35,8 @@ Public Class frmDBPfadACLTesten
 
                 Application.DoEvents()
             Catch ex As Exception
-
+                Me.Cursor = System.Windows.Forms.Cursors.Default
+                MsgBox(ex.Message, MsgBoxStyle.Critical, "RENBEDOR Prüfbuch")
             End Try
             Me.ResumeLayout()
             Exit Sub

@@ -21,7 +21,7 @@ Public Class frmGlossar
             ' The name must match the embedded resource exactly; otherwise no stream is returned
             ' and the reader below throws.
             stream = assembly.GetManifestResourceStream("LorriFen.Kurzbeschreibung_Spaltenaufbau.rtf")
-            Using streamReader As Object = New IO.StreamReader(stream, System.Text.Encoding.UTF8)
+            Using streamReader As IO.StreamReader = New IO.StreamReader(stream, System.Text.Encoding.UTF8)
                 rtfInhalt = CStr(streamReader.ReadToEnd())
             End Using
         Catch ex As Exception

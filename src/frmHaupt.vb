@@ -428,6 +428,7 @@ Public Class frmHaupt
             End If
 
         Catch ex As System.Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "RENBEDOR Prüfbuch")
         End Try
 
         ' FormResumeLayout Austausch

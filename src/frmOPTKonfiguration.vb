@@ -132,9 +132,8 @@ Public Class frmOPTKonfiguration
 
    Private Function Datenschreiben() As Boolean
 
-      ' False only when the passwords differ or the connection cannot open, and then the dialog
-      ' stays open. Read or save errors later are only shown in a message box, and the result is
-      ' still True.
+      ' False when the passwords differ, the connection cannot open or the read or save fails,
+      ' and then the dialog stays open.
       Datenschreiben = False 'vorbelegt für triggern Datenschreiben
 
       If Not (txtSYSProxyPassword.Text = txtSYSProxyPassword2.Text) Then
@@ -147,16 +146,10 @@ Public Class frmOPTKonfiguration
       Try
          dbConn.Open()
       Catch ex As Exception
+         MsgBox(ex.Message, MsgBoxStyle.Critical, "RENBEDOR Prüfbuch")
          dbConn.Dispose()
          Exit Function
       End Try
-
-      ' The globals are reset and then refilled from the row that is written.
-      strSYSProxyServer = ""
-      strSYSProxyUser = ""
-      strSYSProxyPassword = ""
-      strSYSProxyDomain = ""
-      strSYSProxyAuthType = 0
 
       'DATASET füllen
       Dim myAdapter As OleDbDataAdapter
@@ -174,11 +167,20 @@ Public Class frmOPTKonfiguration
          myCommand.Dispose()
       Catch ex As Exception
          MsgBox(ex.Message, MsgBoxStyle.Critical, "RENBEDOR Prüfbuch")
-         ' Handle the exception by displaying a message and continuing.
+         ' Without the table nothing can be written; the proxy settings stay as they are.
+         dbConn.Dispose()
+         Exit Function
       Finally
          myAdapter.Dispose()
          myCommand.Dispose()
       End Try
+
+      ' The globals are reset and then refilled from the row that is written.
+      strSYSProxyServer = ""
+      strSYSProxyUser = ""
+      strSYSProxyPassword = ""
+      strSYSProxyDomain = ""
+      strSYSProxyAuthType = 0
 
       ' Only the first row is used. When the table is empty, a new row gets a Guid string as
       ' IDProxy.
@@ -231,7 +233,9 @@ Public Class frmOPTKonfiguration
          myAdapter.Dispose()
       Catch ex As Exception
          MsgBox(ex.Message, MsgBoxStyle.Critical, "RENBEDOR Prüfbuch")
-         ' Handle the exception by displaying a message and continuing.
+         ' Not saved: the dialog stays open.
+         dbConn.Dispose()
+         Exit Function
       Finally
       End Try
 

@@ -71,8 +71,8 @@ Public Class frmPrintKonfiguration
         writer.Dispose()
 
         Dim cn As OleDbConnection = New OleDbConnection(strConnectionWrite)
-        ' If the connection can't be opened, the function leaves with False, so the dialog stays
-        ' open.
+        ' If the connection can't be opened, or the row can't be read or written below, the
+        ' function leaves with False, so the dialog stays open.
         Try
             cn.Open()
         Catch ex As Exception
@@ -101,6 +101,9 @@ Public Class frmPrintKonfiguration
             cmd.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message, vbCritical, "RENBEDOR Prüfbuch")
+            ' Without the row nothing can be written, so the dialog stays open as well.
+            cn.Dispose()
+            Exit Function
         Finally
             da.Dispose()
             cmd.Dispose()
@@ -136,7 +139,9 @@ Public Class frmPrintKonfiguration
             cb.Dispose()
             da.Dispose()
         Catch ex As Exception
-
+            MsgBox(ex.Message, vbCritical, "RENBEDOR Prüfbuch")
+            cn.Dispose()
+            Exit Function
         Finally
 
         End Try

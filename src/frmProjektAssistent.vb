@@ -469,7 +469,7 @@ Public Class frmProjektAssistent
                 Next
 
 
-                Dim myOGNodeList As System.Xml.XmlNodeList
+                Dim myOGNodeList As System.Xml.XmlNodeList = Nothing
                 For Each myHGNode As System.Xml.XmlNode In nodORDHG.ChildNodes
                     Select Case myHGNode.Name.ToLower
                         Case strNamespaceName & "og-liste"
@@ -479,7 +479,8 @@ Public Class frmProjektAssistent
 
                 Next
 
-                If strNr <> "" Then
+                ' An hg without og-liste has no lb entries to check.
+                If strNr <> "" And Not IsNothing(myOGNodeList) Then
                     CheckOGDaten(myDocument, myOGNodeList, strNamespaceName, strLBKennung, strVersionsnummer)
 
                 End If
@@ -842,21 +843,20 @@ Public Class frmProjektAssistent
             dtProjekt.Dispose()
 
             ' Inspection items are written only when both the export table and the book data
-            ' exist.
+            ' exist. If they fail, the result stays False.
             If Not IsNothing(aktProjektDetail.dtDatenExport) Then
                 If Not IsNothing(aktProjektDetail.dtDatenPruefbuch) Then
-                    DatenschreibenProjektDaten(myConnUserWrite)
+                    If Not DatenschreibenProjektDaten(myConnUserWrite) Then Exit Try
                 End If
             End If
 
+            bolResult = True
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.OkOnly)
         End Try
 
         myConnUserWrite.Close()
         myConnUserWrite.Dispose()
-
-        bolResult = True
 
         Return bolResult
 
@@ -1024,11 +1024,10 @@ Public Class frmProjektAssistent
                 myDataAdapter.Dispose()
                 dtProjektDaten.Dispose()
 
+                bolResult = True
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.OkOnly)
             End Try
-
-            bolResult = True
         End If
 
         Return bolResult

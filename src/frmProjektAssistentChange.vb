@@ -456,9 +456,11 @@ Public Class frmProjektAssistentChange
     End Sub
 
     Private Sub cmb_ValueChanged(sender As Object, e As System.EventArgs) Handles cmbIDPruefbuch.ValueChanged
-        ' The blank entry or a cleared combo has empty text and triggers nothing.
+        ' The blank entry or a cleared combo has empty text and triggers nothing. MakeDatenComplete
+        ' releases the data and the validator, so one book is chosen per run.
         If cmbIDPruefbuch.Text <> "" Then
             MakeDatenComplete(cmbIDPruefbuch.Value.ToString)
+            cmbIDPruefbuch.Enabled = False
         End If
     End Sub
 
@@ -484,7 +486,7 @@ Public Class frmProjektAssistentChange
 
     ''' <summary>
     ''' Updates the project row and then its inspection rows on one open connection. Errors inside
-    ''' are shown as a message box.
+    ''' are shown as a message box and give False.
     ''' </summary>
     Private Function Datenschreiben() As Boolean
         Dim fdReturn As Boolean
@@ -573,13 +575,13 @@ Public Class frmProjektAssistentChange
                 If IsNothing(aktProjektDetail.dtDatenExport) = False Then
                     If IsNothing(aktProjektDetail.dtDatenPruefbuch) = False Then
                         DatenloeschenProjekteDatenExport(myConnUserData)
-                        DatenschreibenProjektDaten(myConnUserData)
+                        If DatenschreibenProjektDaten(myConnUserData) = False Then Exit Try
                     End If
                 End If
 
             End If
 
-
+            fdReturn = True
         Catch exc As Exception
             MsgBox(exc.Message)
 
@@ -587,7 +589,6 @@ Public Class frmProjektAssistentChange
 
         myConnUserData.Close()
         myConnUserData.Dispose()
-        fdReturn = True
 
         Return fdReturn
     End Function
@@ -827,11 +828,10 @@ Public Class frmProjektAssistentChange
                 locAdapter.Dispose()
                 dtData.Dispose()
 
+                fdReturn = True
             Catch exc As Exception
                 MsgBox(exc.Message)
             End Try
-
-            fdReturn = True
         End If
 
         Return fdReturn

@@ -663,7 +663,7 @@ Partial Public Class frmProjekteEingabe
             If Me.txtProjektkennung.Text = "" Then
                 MsgBox("Bitte tragen Sie eine Bezeichnung ein!", MsgBoxStyle.Critical)
                 Me.txtProjektkennung.Focus()
-                Exit Function
+                Exit Try
             End If
 
             '# staProjekte
@@ -714,7 +714,7 @@ Partial Public Class frmProjekteEingabe
             cbPTemp.Dispose()
             daUserDataTemp7.Dispose()
 
-
+            Datenschreiben = True
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -723,8 +723,6 @@ Partial Public Class frmProjekteEingabe
         ' open between saves.
         myConnUserData.Close()
         myConnUserData.Dispose()
-
-        Datenschreiben = True
 
     End Function
 

@@ -286,10 +286,10 @@ Partial Public Class frmProjekteEingabe
                         myCommand.Dispose()
                 End Select
             Next
+            bolReturn = True
         Catch exc As Exception
             MsgBox(exc.Message)
         End Try
-        bolReturn = True
         Return bolReturn
 
     End Function
@@ -319,17 +319,19 @@ Partial Public Class frmProjekteEingabe
             Case "frmProjektEingabeMnuProjektSpeichern"
                 ' Kopf, dann die Positionen nach ihrem Status; ONLV-Datei und Schema bleiben wie gelesen
                 If Datenschreiben() Then
+                    Dim bolGespeichert As Boolean = False
                     Try
                         myConnUserData = New OleDbConnection(strConnectionUserWrite)
                         myConnUserData.Open()
-                        DatenschreibenProjektDaten()
+                        bolGespeichert = DatenschreibenProjektDaten()
                         myConnUserData.Close()
                         myConnUserData.Dispose()
                     Catch ex As Exception
                         MsgBox(ex.Message)
                     End Try
                     bolAktGeaendert = True
-                    MainUltraToolbarsManager.Tools("frmProjektEingabeMnuProjektSpeichern").SharedProps.Enabled = False
+                    ' Positionen nicht gespeichert: Speichern bleibt frei
+                    MainUltraToolbarsManager.Tools("frmProjektEingabeMnuProjektSpeichern").SharedProps.Enabled = Not bolGespeichert
                 End If
             Case "frmProjektEingabeMnuProjektDrucken", "frmProjektEingabeMnuProjektDruckenA3"
                 Me.Cursor = Cursors.WaitCursor
@@ -544,6 +546,7 @@ Partial Public Class frmProjekteEingabe
                     myConnUserData.Open()
                 Catch ex As Exception
                     MsgBox(ex.Message)
+                    aktfrmHaupt.Enabled = True
                     Me.Close()
                     Return
                 End Try
@@ -552,6 +555,8 @@ Partial Public Class frmProjekteEingabe
                     myConnData.Open()
                 Catch ex As Exception
                     MsgBox(ex.Message)
+                    myConnUserData.Dispose()
+                    aktfrmHaupt.Enabled = True
                     Me.Close()
                     Return
                 End Try
@@ -572,6 +577,8 @@ Partial Public Class frmProjekteEingabe
                 End If
             Catch exc As Exception
                 MsgBox(exc.Message)
+                myConnData.Dispose()
+                myConnUserData.Dispose()
             End Try
             Me.Enabled = True
             Me.Refresh()

@@ -212,6 +212,7 @@ Public Class frmPruefbuchEingabe
 
             Catch exp As Exception
                 frmP.Dispose()
+                MsgBox(exp.Message)
 
                 aktfrmHaupt.Enabled = True
 
@@ -976,7 +977,7 @@ Public Class frmPruefbuchEingabe
 
             Catch exp As Exception
                 MsgBox(exp.Message)
-
+                myConnData.Dispose()
             End Try
 
             Me.Enabled = True
@@ -1002,7 +1003,9 @@ Public Class frmPruefbuchEingabe
 
     Private Sub dgPruefbuchDaten_DoubleClickRow(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.DoubleClickRowEventArgs) Handles dgPruefbuchDaten.DoubleClickRow
 
-        ' Takes the cell text; an empty ID would open the entry form as new.
+        ' Takes the cell text; an empty ID (the filter row) opens nothing, since the view offers no
+        ' new entry.
+        If e.Row.Cells("IDPruefbuchDaten").Text = "" Then Exit Sub
         Call openPruefbuchDaten(e.Row.Cells("IDPruefbuchDaten").Text)
 
     End Sub

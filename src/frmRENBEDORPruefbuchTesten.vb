@@ -101,8 +101,9 @@ Public Class frmRENBEDORPruefbuchTesten
             txtMeldung.Text &= "Die Verbindung mit dem RENBEDOR-Service konnte NICHT hergestellt werden." & ControlChars.CrLf & ControlChars.CrLf
             txtMeldung.Text &= "Aufgerufenes SOAP-Service (Port 80): http://www.pruefdienst.example/Pruefdienst/Pruefdienst.asmx" & ControlChars.CrLf & ControlChars.CrLf
             txtMeldung.Text &= ex.Message
-            MyPruefbuch.Dispose()
             bolFehler = True
+        Finally
+            If MyPruefbuch IsNot Nothing Then MyPruefbuch.Dispose()
         End Try
         If bolFehler = False Then
             txtMeldung.Text &= "Die Verbindung mit dem RENBEDOR-Service wurde erfolgreich hergestellt." & ControlChars.CrLf & ControlChars.CrLf

@@ -232,8 +232,8 @@ Module modAbgleich
                     If col.ColumnName = "ArtikelLink" Or col.ColumnName = "ArtikelDatei" Or col.ColumnName = "ArtikelExt" Then
                       ' For the file columns, an empty server value against a filled client value
                       ' does not count as a change. Example: server "" and client "a.pdf" leaves
-                      ' the row alone. If another column differs, though, the copy loop below
-                      ' still writes "" over "a.pdf".
+                      ' the row alone. If another column differs, the copy loop below keeps
+                      ' "a.pdf" too.
                       If Not (row(col.ColumnName) = "" And rowDownload(col.ColumnName) <> "") Then
                         bolAenderung = True
                       End If
@@ -311,6 +311,10 @@ Module modAbgleich
                   rowDownload(col.ColumnName) = row(col.ColumnName)
                 End If
               Else
+                ' A restored client link stays when the server's is empty (see above).
+                If col.ColumnName = "ArtikelLink" Or col.ColumnName = "ArtikelDatei" Or col.ColumnName = "ArtikelExt" Then
+                  If row(col.ColumnName) = "" And rowDownload(col.ColumnName) <> "" Then Continue For
+                End If
                 bolAenderung = False
                 If Not (IsDBNull(rowDownload(col.ColumnName)) And IsDBNull(row(col.ColumnName))) Then
                   If IsDBNull(row(col.ColumnName)) Then
@@ -554,6 +558,10 @@ Module modAbgleich
                   rowDownload(col.ColumnName) = row(col.ColumnName)
                 End If
               Else
+                ' A restored client link stays when the server's is empty (see above).
+                If col.ColumnName = "DateiLink" Or col.ColumnName = "DateiDatei" Or col.ColumnName = "DateiExt" Then
+                  If row(col.ColumnName) = "" And rowDownload(col.ColumnName) <> "" Then Continue For
+                End If
                 bolAenderung = False
                 If Not (IsDBNull(rowDownload(col.ColumnName)) And IsDBNull(row(col.ColumnName))) Then
                   If IsDBNull(row(col.ColumnName)) Then

@@ -141,8 +141,8 @@ Module modAppAbleich
                                             ' against a filled client value is not a difference.
                                             ' Example: server "" and client "x.pdf" is no change;
                                             ' server "x.pdf" and client "" is a change. If another
-                                            ' column differs, the copy pass below still overwrites
-                                            ' the client value with the server's "".
+                                            ' column differs, the copy pass below keeps the
+                                            ' client value too.
                                             Case "ArtikelLink", "ArtikelDatei", "ArtikelExt"
                                                 If Not (drSource(dcCol.ColumnName) = "" And drDest(dcCol.ColumnName) <> "") Then
                                                     bolDatenfehler = True
@@ -156,16 +156,16 @@ Module modAppAbleich
                         End If
                     End If
                 Next
-                ' Copy pass: every server column except md5FGD is written into the client row.
-                ' upDownload starts False and becomes True only when one of the listed date or
-                ' article columns actually differs. Because md5FGD is skipped, a difference in the
-                ' hash alone marks the row changed but neither copies the hash nor sets
-                ' upDownload.
+                ' Copy pass: every server column is written into the client row, md5FGD upper-cased.
+                ' upDownload starts False and becomes True only when the hash or one of the listed
+                ' date or article columns actually differs.
                 If bolDatenfehler Then
                     drDest.BeginEdit()
                     drDest("upDownload") = False
                     For Each dcCol In dsServer.Tables(strTable).Columns
                         If dcCol.ColumnName = "md5FGD" Then
+                            If UCase(drDest("md5FGD")) <> UCase(drSource("md5FGD")) Then drDest("upDownload") = True
+                            drDest("md5FGD") = UCase(drSource("md5FGD"))
                         Else
                             ' A null server date is copied as is and never sets upDownload.
                             If dcCol.DataType.ToString = "System.DateTime" Then
@@ -219,6 +219,11 @@ Module modAppAbleich
                                     drDest(dcCol.ColumnName) = drSource(dcCol.ColumnName)
                                 End If
                             Else
+                                ' A restored client link stays when the server's is empty (see above).
+                                Select Case dcCol.ColumnName
+                                    Case "ArtikelLink", "ArtikelDatei", "ArtikelExt"
+                                        If drSource(dcCol.ColumnName) = "" And drDest(dcCol.ColumnName) <> "" Then Continue For
+                                End Select
                                 bolDatenfehler = False
                                 If IsDBNull(drDest(dcCol.ColumnName)) And IsDBNull(drSource(dcCol.ColumnName)) Then
                                     'Beide IsNull --> unverändert

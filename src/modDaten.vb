@@ -50,6 +50,7 @@ Module modDaten
         Catch ex As Exception
             strError = "Conn"
             myConnUser.Dispose()
+            myConn.Dispose()
             Return strError
         End Try
 

@@ -30,10 +30,11 @@ Module modExtractDBFile
                     'RENBEDORPruef7.accdb    ResourceName
                     Using ms As New MemoryStream(My.Resources.RENBEDORPruef7)
                         Dim strFullName As String = System.IO.Path.Combine(strPath, strFilename)
-                        Dim fs As New FileStream(strFullName, FileMode.Create)
-                        ms.WriteTo(fs)
-                        fs.Close()
-                        fs.Dispose()
+                        Using fs As New FileStream(strFullName, FileMode.Create)
+                            ms.WriteTo(fs)
+                            fs.Close()
+                            fs.Dispose()
+                        End Using
                         If File.Exists(strFullName) Then
                             modFileDirRights.SetAccountRights(strFullName)
                         End If
@@ -43,10 +44,11 @@ Module modExtractDBFile
                     'RENBEDORPruef7User.accdb   ResourceName
                     Using ms As New MemoryStream(My.Resources.RENBEDORPruef7User)
                         Dim strFullName As String = System.IO.Path.Combine(strPath, strFilename)
-                        Dim fs As New FileStream(strFullName, FileMode.Create)
-                        ms.WriteTo(fs)
-                        fs.Close()
-                        fs.Dispose()
+                        Using fs As New FileStream(strFullName, FileMode.Create)
+                            ms.WriteTo(fs)
+                            fs.Close()
+                            fs.Dispose()
+                        End Using
                         If File.Exists(strFullName) Then
                             modFileDirRights.SetAccountRights(strFullName)
                         End If
@@ -66,6 +68,7 @@ Module modExtractDBFile
             Dim frm As New System.Windows.Forms.Form()
             frm.TopMost = True
             MessageBox.Show(frm, ex.Message, "Info")
+            frm.Dispose()
         End Try
         Return blnAllDone
 

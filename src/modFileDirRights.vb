@@ -26,11 +26,11 @@ Module modFileDirRights
 
             Dim fSecurity As FileSecurity = File.GetAccessControl(strPath, AccessControlSections.Access)
 
-            Dim id As New SecurityIdentifier("S-1-1-0") 'SID = Jeder
+            Dim id As New SecurityIdentifier("S-1-5-32-545") 'SID = Benutzer
 
             Dim ntAccount As NTAccount = id.Translate(GetType(NTAccount))
 
-            Dim frAccessRule As New FileSystemAccessRule(ntAccount, FileSystemRights.FullControl, AccessControlType.Allow)
+            Dim frAccessRule As New FileSystemAccessRule(ntAccount, FileSystemRights.Modify, AccessControlType.Allow)
 
             fSecurity.AddAccessRule(frAccessRule)
 
@@ -42,6 +42,7 @@ Module modFileDirRights
             Dim frm As New System.Windows.Forms.Form()
             frm.TopMost = True
             MessageBox.Show(frm, ex.Message, "Berechtigungen setzen", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            frm.Dispose()
         End Try
 
         Return bolAllDone
@@ -298,14 +299,14 @@ Module modFileDirRights
 
 
     ''' <summary>
-    ''' Ohne ACLs (Linux, macOS): Jeder erhält Lesen und Schreiben (Ordner auch Durchsuchen) über die
-    ''' Berechtigungsbits des Dateisystems.
+    ''' Ohne ACLs (Linux, macOS): Besitzer und Gruppe erhalten Lesen und Schreiben, alle anderen Lesen
+    ''' (Ordner auch Durchsuchen) über die Berechtigungsbits des Dateisystems.
     ''' </summary>
     Private Function SetAccountRightsUnix(ByVal strPath As String) As Boolean
         Dim aktStat As Mono.Unix.Native.Stat
         strPath = strPath.Replace("\", "/")
         If Mono.Unix.Native.Syscall.stat(strPath, aktStat) <> 0 Then Return False
-        Dim aktModus As Mono.Unix.Native.FilePermissions = Mono.Unix.Native.FilePermissions.S_IRUSR Or Mono.Unix.Native.FilePermissions.S_IWUSR Or Mono.Unix.Native.FilePermissions.S_IRGRP Or Mono.Unix.Native.FilePermissions.S_IWGRP Or Mono.Unix.Native.FilePermissions.S_IROTH Or Mono.Unix.Native.FilePermissions.S_IWOTH
+        Dim aktModus As Mono.Unix.Native.FilePermissions = Mono.Unix.Native.FilePermissions.S_IRUSR Or Mono.Unix.Native.FilePermissions.S_IWUSR Or Mono.Unix.Native.FilePermissions.S_IRGRP Or Mono.Unix.Native.FilePermissions.S_IWGRP Or Mono.Unix.Native.FilePermissions.S_IROTH
         If Directory.Exists(strPath) Then aktModus = aktModus Or Mono.Unix.Native.FilePermissions.S_IXUSR Or Mono.Unix.Native.FilePermissions.S_IXGRP Or Mono.Unix.Native.FilePermissions.S_IXOTH
         Return Mono.Unix.Native.Syscall.chmod(strPath, (aktStat.st_mode And Mono.Unix.Native.FilePermissions.ALLPERMS) Or aktModus) = 0
     End Function

@@ -8,7 +8,7 @@ Module modForm
 
         If Not FormIsLoaded(strFormName, frmAktuell) Then
 
-        Dim frm As New Form
+        Dim frm As Form = CType(Activator.CreateInstance(Type.GetType(Reflection.Assembly.GetExecutingAssembly().GetName().Name & "." & strFormName, True, True)), Form)
         frm.MdiParent = frmAktuell
         frm.ControlBox = False
         frm.StartPosition = FormStartPosition.CenterParent

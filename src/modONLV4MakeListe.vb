@@ -54,9 +54,7 @@ Module modONLV4MakeListe
                 ' the next main group is filled.
                 Dim aktONLV4Liste As ONLV4Liste
 
-                ' One GUID is made per main group and copied into every row below it, so
-                ' IDProjekteDaten is shared by all rows of that main group and is not unique per
-                ' row.
+                ' A first GUID per main group; MakeONLV4ListeSchreiben gives each row its own.
                 aktONLV4Liste.strIDProjekteDaten = Guid.NewGuid.ToString
                 aktONLV4Liste.strIDProjekte = strIDProjekte
                 aktONLV4Liste.strIDProjekteHG = ""
@@ -83,11 +81,9 @@ Module modONLV4MakeListe
 
 
                 aktONLV4Liste.strIDProjekteHG = drAktHG.Item("IDProjekteHG").ToString
-                ' Item returns Object and is converted implicitly to String here, so a DBNull in
-                ' HGNr or HGUeberschrift throws. The ID line above uses ToString and turns DBNull
-                ' into "".
-                aktONLV4Liste.strHGNr = drAktHG.Item("HGNr")
-                aktONLV4Liste.strHGUeberschrift = drAktHG.Item("HGUeberschrift")
+                ' ToString turns a DBNull number or heading into "", as for the ID above.
+                aktONLV4Liste.strHGNr = drAktHG.Item("HGNr").ToString
+                aktONLV4Liste.strHGUeberschrift = drAktHG.Item("HGUeberschrift").ToString
 
                 Dim drOG() As DataRow = dsONLV4.Tables("staProjekteOG").Select("IDProjekteHG = '" & aktONLV4Liste.strIDProjekteHG & "'",
                                                                                "OGNr")
@@ -110,8 +106,8 @@ Module modONLV4MakeListe
 
             For Each drAktOG In drOG
                 aktONLV4Liste.strIDProjekteOG = drAktOG.Item("IDProjekteOG").ToString
-                aktONLV4Liste.strOGNr = drAktOG.Item("OGNr")
-                aktONLV4Liste.strOGUeberschrift = drAktOG.Item("OGUeberschrift")
+                aktONLV4Liste.strOGNr = drAktOG.Item("OGNr").ToString
+                aktONLV4Liste.strOGUeberschrift = drAktOG.Item("OGUeberschrift").ToString
 
 
                 Dim drLG() As DataRow = dsONLV4.Tables("staProjekteLG").Select("IDProjekteOG = '" & aktONLV4Liste.strIDProjekteOG & "'",
@@ -133,8 +129,8 @@ Module modONLV4MakeListe
         If drLG.Length > 0 Then
             For Each drAktLG In drLG
                 aktONLV4Liste.strIDProjekteLG = drAktLG.Item("IDProjekteLG").ToString
-                aktONLV4Liste.strLGNr = drAktLG.Item("LGNr")
-                aktONLV4Liste.strLGUeberschrift = drAktLG.Item("LGUeberschrift")
+                aktONLV4Liste.strLGNr = drAktLG.Item("LGNr").ToString
+                aktONLV4Liste.strLGUeberschrift = drAktLG.Item("LGUeberschrift").ToString
 
                 Dim drULG() As DataRow = dsONLV4.Tables("staProjekteULG").Select("IDProjekteLG = '" & aktONLV4Liste.strIDProjekteLG & "'",
                                                                                "ULGNr")
@@ -158,8 +154,8 @@ Module modONLV4MakeListe
         If drULG.Length > 0 Then
             For Each drAktULG In drULG
                 aktONLV4Liste.strIDProjekteULG = drAktULG.Item("IDProjekteULG").ToString
-                aktONLV4Liste.strULGNr = drAktULG.Item("ULGNr")
-                aktONLV4Liste.strULGUeberschrift = drAktULG.Item("ULGUeberschrift")
+                aktONLV4Liste.strULGNr = drAktULG.Item("ULGNr").ToString
+                aktONLV4Liste.strULGUeberschrift = drAktULG.Item("ULGUeberschrift").ToString
 
                 Dim drULGPos() As DataRow = dsONLV4.Tables("staProjekteULGPos").Select("IDProjekteULG = '" & aktONLV4Liste.strIDProjekteULG & "'",
                                                                                "GrundtextNr")
@@ -183,13 +179,13 @@ Module modONLV4MakeListe
         If drULGPos.Length > 0 Then
             For Each drAktULGPos In drULGPos
                 aktONLV4Liste.strIDProjekteULGPos = drAktULGPos.Item("IDProjekteULGPos").ToString
-                aktONLV4Liste.strGrundtextNr = drAktULGPos.Item("GrundtextNr")
-                aktONLV4Liste.strPosStichwort = drAktULGPos.Item("Stichwort")
+                aktONLV4Liste.strGrundtextNr = drAktULGPos.Item("GrundtextNr").ToString
+                aktONLV4Liste.strPosStichwort = drAktULGPos.Item("Stichwort").ToString
                 ' These stay "" in header rows of service groups and subgroups because they are
                 ' set only at position level and below.
-                aktONLV4Liste.strEinheit = drAktULGPos.Item("Einheit")
-                aktONLV4Liste.strLeistungsteil = drAktULGPos.Item("Leistungsteil")
-                aktONLV4Liste.strLVMenge = drAktULGPos.Item("LVMenge")
+                aktONLV4Liste.strEinheit = drAktULGPos.Item("Einheit").ToString
+                aktONLV4Liste.strLeistungsteil = drAktULGPos.Item("Leistungsteil").ToString
+                aktONLV4Liste.strLVMenge = drAktULGPos.Item("LVMenge").ToString
 
                 Dim drULGPosFolgePos() As DataRow = dsONLV4.Tables("staProjekteULGPosFolgePos").Select("IDProjekteULGPos = '" & aktONLV4Liste.strIDProjekteULGPos & "'",
                                                                                "FolgepositionNr")
@@ -212,11 +208,11 @@ Module modONLV4MakeListe
         If drULGPosFolPos.Length > 0 Then
             For Each drAktULGPosFolPos In drULGPosFolPos
                 aktONLV4Liste.strIDProjekteULGPosFolgePos = drAktULGPosFolPos.Item("IDProjekteULGPosFolgePos").ToString
-                aktONLV4Liste.strFolgepositionNr = drAktULGPosFolPos.Item("FolgepositionNr")
-                aktONLV4Liste.strFPosStichwort = drAktULGPosFolPos.Item("Stichwort")
-                aktONLV4Liste.strEinheit = drAktULGPosFolPos.Item("Einheit")
-                aktONLV4Liste.strLeistungsteil = drAktULGPosFolPos.Item("Leistungsteil")
-                aktONLV4Liste.strLVMenge = drAktULGPosFolPos.Item("LVMenge")
+                aktONLV4Liste.strFolgepositionNr = drAktULGPosFolPos.Item("FolgepositionNr").ToString
+                aktONLV4Liste.strFPosStichwort = drAktULGPosFolPos.Item("Stichwort").ToString
+                aktONLV4Liste.strEinheit = drAktULGPosFolPos.Item("Einheit").ToString
+                aktONLV4Liste.strLeistungsteil = drAktULGPosFolPos.Item("Leistungsteil").ToString
+                aktONLV4Liste.strLVMenge = drAktULGPosFolPos.Item("LVMenge").ToString
 
                 MakeONLV4ListeSchreiben(dtONLV4Liste, aktONLV4Liste)
             Next
@@ -225,6 +221,7 @@ Module modONLV4MakeListe
     End Sub
     Private Sub MakeONLV4ListeSchreiben(ByRef dtONLV4Liste As DataTable, ByVal aktONLV4Liste As ONLV4Liste)
         Dim drLVPos As DataRow = dtONLV4Liste.NewRow
+        aktONLV4Liste.strIDProjekteDaten = Guid.NewGuid.ToString
 
         drLVPos.Item("IDProjekteDaten") = aktONLV4Liste.strIDProjekteDaten
         drLVPos.Item("IDProjekte") = aktONLV4Liste.strIDProjekte

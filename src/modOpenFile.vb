@@ -41,17 +41,28 @@ Module modOpenFile
         Catch
             Exit Sub
         End Try
-        ' The command is cut before "%1" and the program path is re-quoted, e.g. "C:\App\app.exe"
-        ' "%1" becomes "C:\App\app.exe" "file". Arguments after %1 are dropped.
+        ' The command is cut before "%1", e.g. "C:\App\app.exe" /n "%1" becomes
+        ' "C:\App\app.exe" /n "file". An unquoted program path is quoted as a whole. Arguments
+        ' after %1 are dropped.
         posFound = InStr(1, strOpen, "%1")
         If posFound > 0 Then
             strOpen = strOpen.Substring(0, posFound - 1)
-            strOpen = Replace(strOpen, ControlChars.Quote, "")
-            strOpen = ControlChars.Quote & Trim(strOpen) & ControlChars.Quote & " "
+            If strOpen.StartsWith(ControlChars.Quote) Then
+                ' Only the quote that opened "%1" goes; the switches stay.
+                If strOpen.EndsWith(ControlChars.Quote) Then strOpen = strOpen.Substring(0, strOpen.Length - 1)
+            Else
+                strOpen = Replace(strOpen, ControlChars.Quote, "")
+                strOpen = ControlChars.Quote & Trim(strOpen) & ControlChars.Quote & " "
+            End If
         End If
         strOpen = strOpen & " " & ControlChars.Quote & strFile & ControlChars.Quote
-        ' Wait is False, so this returns at once, and the timeout is not used.
-        Call Shell(strOpen, AppWinStyle.NormalFocus, False, -1)
+        ' Wait is False, so this returns at once, and the timeout is not used. A program that is
+        ' gone exits quietly like a failed lookup.
+        Try
+            Call Shell(strOpen, AppWinStyle.NormalFocus, False, -1)
+        Catch
+            Exit Sub
+        End Try
     End Sub
 
 

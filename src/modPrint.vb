@@ -224,6 +224,12 @@ Module modPrint
         c1r = New C1Report
         c1r.Load(document, "staProjekteDaten")
 
+        If bolA3 = True Then
+            c1r.Layout.PaperSize = System.Drawing.Printing.PaperKind.A3
+        Else
+            c1r.Layout.PaperSize = System.Drawing.Printing.PaperKind.A4
+        End If
+
         c1r.Fields("lblProjektkennung").Text = strProjektkennung
         c1r.Fields("lblPrüfbuch").Text = "Prüfbuch " & strPruefbuch
         c1r.Fields("lblPersonalisierung").Text = "Personalisiert für: " & strSYSAppKunde & ", " _
@@ -254,8 +260,9 @@ Module modPrint
         Next
 
         ' Usable width in twips, less a 30-twip gap between columns. For example, 5 columns give
-        ' 14910 - 4*30 = 14790.
+        ' 14910 - 4*30 = 14790 on A4. A3 landscape is 123 mm (6973 twips) wider.
         Dim lngGesBreite As Long = 14910
+        If bolA3 = True Then lngGesBreite = lngGesBreite + 6973
         If intFelderAnzahl > 1 Then
             lngGesBreite = lngGesBreite - ((intFelderAnzahl - 1) * 30)
         Else
@@ -343,6 +350,7 @@ Module modPrint
             ' Next column starts after this one plus the same 30-twip gap subtracted above.
             lngActLeft = lngActLeft + (lngAktWidth + 30)
         Next
+        grafic.Dispose()
 
         c1r.DataSource.ConnectionString = ""
         c1r.DataSource.RecordSource = ""

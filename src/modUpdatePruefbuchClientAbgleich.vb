@@ -29,14 +29,15 @@ Module modUpdatePruefbuchClientAbgleich
         ' caller's.
         dsUpdate = dsClientDaten
 
-        'Daten des Clients übertragen
-        WritePruefbuch()
-        WritePruefbuchDaten()
+        'Daten des Clients übertragen; jede Funktion gibt ihren Fehlertext zurück
+        Dim strFehler As String = WritePruefbuch()
+        strFehler &= WritePruefbuchDaten()
 
         'Connection lösen
         myConnData.Close()
         myConnData.Dispose()
 
+        Return strFehler = ""
     End Function
 
     Private Function WritePruefbuch() As String
@@ -54,6 +55,7 @@ Module modUpdatePruefbuchClientAbgleich
             myDataAdapter.Fill(dsUpdate, "staPruefbuch")
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "RENBEDOR Prüfbuch")
+            WritePruefbuch = ex.Message
         Finally
             myDataAdapter.Dispose()
             myCmd.Dispose()
@@ -72,6 +74,7 @@ Module modUpdatePruefbuchClientAbgleich
             myDataAdapter.Fill(dsUpdate, "staPruefbuchDaten")
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "RENBEDOR Pruefbuch")
+            WritePruefbuchDaten = ex.Message
         Finally
             myDataAdapter.Dispose()
             myCmd.Dispose()

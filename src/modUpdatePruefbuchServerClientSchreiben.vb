@@ -62,6 +62,7 @@ Module modUpdatePruefbuchServerClientSchreiben
                 Exit Function
             End If
             myConnData.Close()
+            WriteUpdatePruefbuchServerClient = True
 
         Catch ex As Exception
             Call subMeldung("Fehler Datenschreiben")

@@ -350,7 +350,7 @@ EndFunc:
             frmAktLokalWebUpdate.intCopyPgbDetailValue = 0
             Try
                 ws.UpdateEnde(strUpdateToken, strClientInfoEncrypt("NEIN"), strClientInfoEncrypt(strInfo))
-            Finally
+            Catch
 
             End Try
 
@@ -360,7 +360,7 @@ EndFunc:
         Finally
             ' GoTo EndFkt leaves the Try, so this Finally also runs for those jumps, not only for
             ' normal completion and exceptions.
-            ws.Dispose()
+            If ws IsNot Nothing Then ws.Dispose()
         End Try
 
 EndFkt:

@@ -24,6 +24,8 @@ Module modXMLBase64LoadSave
             myFileStream.Dispose()
         Catch ex As Exception
             '#################################################
+            If myFileStream IsNot Nothing Then myFileStream.Dispose()
+            byteDaten = Nothing
         End Try
         Return byteDaten
     End Function
@@ -52,6 +54,7 @@ Module modXMLBase64LoadSave
             strBase64 = System.Convert.ToBase64String(byteDaten)
         Catch ex As Exception
             '#################################################
+            If myFileStream IsNot Nothing Then myFileStream.Dispose()
         End Try
         Return strBase64
     End Function

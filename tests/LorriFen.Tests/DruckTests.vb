@@ -90,6 +90,9 @@ Public Class DruckTests
                                                              Assert.Equal({"010101", "010102A"}, Spalte(c1r, "Gesamtnummer").Select(Function(s) s.Replace(" ", "")))
                                                              Assert.Equal({"HG/OG/LG/ULG/Pos", "Bezeichnung", "EH", "LVM", "Prüfgut", "Prüfart", "Kurzbeschreibung"}, Kopf(c1r).Take(7))
                                                              Assert.Contains(c1r.Sections("Detailbereich").Fields, Function(f) f.Name = "fldPruefgut" AndAlso f.Calculated AndAlso f.Text = "Pruefgut")
+                                                             ' A3 quer: die Spalten nutzen die ganze Breite
+                                                             Assert.Equal(Printing.PaperKind.A3, c1r.Layout.PaperSize)
+                                                             Assert.True(c1r.Sections("Detailbereich").Fields.Max(Function(f) f.Left + f.Width) > 20000)
                                                          End Sub)
         ' Lässt der Filter nichts durch, erscheint keine Vorschau
         frmPE.dgProjektDaten.Controls.Find("txtFilterPruefgut", True)(0).Text = "Fels"
@@ -112,6 +115,20 @@ Public Class DruckTests
                       End Sub)
         Dim arrKopf() As String = {"HG/OG/LG/ULG/Pos", "Prüfgut", "Kurzbeschreibung"}
         Vorschau("frmProjektEingabeMnuProjektDruckenA3", Sub(frmP, c1r) Assert.Equal(arrKopf, Kopf(c1r)))
+        ' Speichern scheitert: Meldung, der Dialog bleibt offen
+        Dim strDatei As String = Path.Combine(strSYSDBPfad, "RENBEDORPruef7.fgd")
+        SqlAusfuehren(strDatei, "CREATE TRIGGER tgSperre BEFORE UPDATE ON staLizenzenNews BEGIN SELECT RAISE(ABORT, 'gesperrt'); END")
+        Dim bolOffen As Boolean = False
+        Konfigurieren(Sub(f)
+                          f.chkMarkieren.Checked = True
+                          f.butWeiter.PerformClick()
+                          bolOffen = Not f.IsDisposed AndAlso f.Visible
+                          f.butTab1Abbruch.PerformClick()
+                      End Sub)
+        Assert.True(bolOffen)
+        Assert.Single(lstMeldungen)
+        SqlAusfuehren(strDatei, "DROP TRIGGER tgSperre")
+        MeldungenLeeren()
         ' Abgebrochen: die gespeicherte Auswahl bleibt
         Konfigurieren(Sub(f)
                           f.chkMarkieren.Checked = True

@@ -49,6 +49,15 @@ Public Class InfoTests
     End Sub
 
     <Fact>
+    Public Sub FensterNachNamenNurEinmalOeffnen()
+        OpenForm("frmGlossar", frmH)
+        OpenForm("frmGlossar", frmH)
+        Dim frmG As frmGlossar = Assert.Single(frmH.MdiChildren.OfType(Of frmGlossar))
+        Assert.Single(frmH.MdiChildren)
+        frmG.Close()
+    End Sub
+
+    <Fact>
     Public Sub LinksGehenAnXdgOpen()
         Dim strLog As String = Path.GetTempFileName()
         Dim strPath As String = Environment.GetEnvironmentVariable("PATH")

@@ -131,6 +131,8 @@ Public Class ModulTests
         Zeile(dsServer, "E", "x", datTag, True, "a.pdf", datTag.AddDays(1), "ab12")
         Zeile(dsClient, "E", "x", datTag, True, "a.pdf", datTag, "ab12")
         Zeile(dsServer, "F", "x", datTag, True, "f.pdf", datTag, "ab12")
+        Zeile(dsServer, "G", "neu", datTag, True, "", datTag, "ab12")
+        Zeile(dsClient, "G", "alt", datTag, True, "g.pdf", datTag, "ab12")
         ' Fassungen: Artikel (Update), Detail mit Datei (auch nur Inhalt), Produktversionen (Datei*-Spalten)
         For Each strFassung As String In {"App", "Datei", "Inhalt", "Produkt"}
             Dim dsS = dsServer.Copy(), dsC = dsClient.Copy()
@@ -145,15 +147,37 @@ Public Class ModulTests
             End Select
             Assert.True(bolAenderungen)
             Assert.Equal("-,-,-,-", Kennungen(dsC, "A"))
-            ' Nur die Prüfsumme anders: übernommen und neu zu laden nur beim Detail mit Datei
-            Assert.Equal(If(strFassung = "Datei", "1,0,1,0", If(strFassung = "Inhalt", "-,-,-,-", "1,0,0,0")), Kennungen(dsC, "B"))
-            Assert.Equal(If(strFassung = "Datei", "FF00", "AB12"), dsC.Tables("tab").Select("ID = 'B'")(0)("md5FGD"))
+            ' Nur die Prüfsumme anders: übernommen und neu zu laden beim Artikel und beim Detail mit Datei
+            Assert.Equal(If(strFassung = "Datei" Or strFassung = "App", "1,0,1,0", If(strFassung = "Inhalt", "-,-,-,-", "1,0,0,0")), Kennungen(dsC, "B"))
+            Assert.Equal(If(strFassung = "Datei" Or strFassung = "App", "FF00", "AB12"), dsC.Tables("tab").Select("ID = 'B'")(0)("md5FGD"))
             Assert.Equal("-,-,-,-", Kennungen(dsC, "C"))
             Assert.Equal("1,0,0,0", Kennungen(dsC, "D"))
             Assert.Equal("1,0,1,0", Kennungen(dsC, "E"))
             Assert.Equal(datTag.AddDays(1), dsC.Tables("tab").Select("ID = 'E'")(0)("Ausgabedatum"))
             Assert.Equal("1,1,1,0", Kennungen(dsC, "F"))
+            ' Wiederhergestellter Link bleibt, auch wenn eine andere Spalte sich ändert
+            Assert.Equal("1,0,0,0", Kennungen(dsC, "G"))
+            Assert.Equal("g.pdf", dsC.Tables("tab").Select("ID = 'G'")(0)(If(strFassung = "Produkt", "DateiDatei", "ArtikelDatei")))
         Next
+    End Sub
+
+    ''' <summary>modOpenFile: das eingetragene Öffnen-Kommando mit Schalter; ein entferntes Programm bleibt still.</summary>
+    <Fact>
+    Public Sub DateiMitDemEingetragenenProgrammOeffnen()
+        Dim strOrdner As String = NeuerDatenordner(False)
+        Dim strProgramm As String = Path.Combine(strOrdner, "oeffnen.sh")
+        Dim strAufruf As String = Path.Combine(strOrdner, "aufruf.txt")
+        Dim strDatei As String = Path.Combine(strOrdner, "Projekt 1.lftest")
+        File.WriteAllText(strProgramm, "#!/bin/sh" & vbLf & "echo ""$@"" > """ & strAufruf & """" & vbLf)
+        Mono.Unix.Native.Syscall.chmod(strProgramm, Mono.Unix.Native.FilePermissions.ACCESSPERMS)
+        Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(".lftest").SetValue("", "LorriFen.Test")
+        Microsoft.Win32.Registry.ClassesRoot.CreateSubKey("LorriFen.Test\shell\open\command").SetValue("", """" & strProgramm & """ -n ""%1""")
+        MakeFileOpen(strDatei)
+        Assert.True(Warten(Function() File.Exists(strAufruf) AndAlso File.ReadAllText(strAufruf) <> ""))
+        ' Monos Shell lässt das erste Argument nach dem Programm fallen, daher nur die Datei
+        Assert.EndsWith(strDatei, File.ReadAllText(strAufruf).Trim())
+        File.Delete(strProgramm)
+        MakeFileOpen(strDatei)
     End Sub
 
     <Fact>

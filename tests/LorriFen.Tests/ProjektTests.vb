@@ -17,6 +17,16 @@ Public Class ProjektTests
         Assert.Contains("Vorversion des Prüfbuches", Meldung(strText.Replace(">7<", ">6<")))
         Assert.Contains("nicht dem Anwendungsbereich", Meldung(strText.Replace("urn:test:a2063", "urn:test:anders")))
         Assert.Contains("Validierung gegen das Prüfbuch-Schema war NICHT erfolgreich", Meldung(strText.Replace(">120<", ">viel<")))
+        ' Scheitert das Schreiben der Positionen: Meldung, der Assistent bleibt offen
+        Dim strUser As String = Path.Combine(strSYSDBUserPfad, "RENBEDORPruef7User.fgd")
+        SqlAusfuehren(strUser, "CREATE TRIGGER tgSperre BEFORE INSERT ON staProjekteDaten BEGIN SELECT RAISE(ABORT, 'gesperrt'); END")
+        Using frmPA As frmProjektAssistent = Pruefen(strText)
+            frmPA.butWeiter.PerformClick()
+            Assert.False(frmPA.aktBOLGeaendert Or frmPA.IsDisposed)
+            Assert.Single(lstMeldungen)
+        End Using
+        SqlAusfuehren(strUser, "DROP TRIGGER tgSperre")
+        MeldungenLeeren()
 
         Dim strID As String = Importieren()
         With GetProjekt(strID)
@@ -43,6 +53,13 @@ Public Class ProjektTests
         SqlAusfuehren(strUser, "INSERT INTO staPruefbuchZ (IDPruefbuchZ, Bezeichnung) VALUES ('Z1', 'Winterdienst')")
         SqlAusfuehren(strUser, "INSERT INTO staPruefbuchZDaten (IDPruefbuchZDaten, IDPruefbuchZ, LG, ULG, Pos, Pruefgut, ZWert) VALUES ('ZD1', 'Z1', '1', '1', '1', 'Frost', 'X')")
         Dim frmL As frmProjekteListe = ListeOeffnen(frmH, strID)
+        ' Lässt sich die Hauptdatei nicht öffnen: Meldung, das Hauptfenster bleibt bedienbar
+        Dim strVerbindung As String = strConnectionRead
+        strConnectionRead = strConnectionRead.Replace(strSYSDBPfad, Path.Combine(strSYSDBPfad, "fehlt"))
+        Klicken(frmH, "frmProjekteListeMnuProjektOeffnen")
+        Assert.True(Warten(Function() frmH.Enabled AndAlso Not frmH.MdiChildren.OfType(Of frmProjekteEingabe).Any()))
+        strConnectionRead = strVerbindung
+        MeldungenLeeren()
         Dim frmPE As frmProjekteEingabe = ProjektOeffnen(frmH, frmL)
         Assert.Equal("ProjektEingabe", frmH.MainUltraToolbarsManager.Ribbon.SelectedTab.Key)
         Assert.Equal("Prüfbuch 2022", frmPE.txsPruefbuch.Text)
@@ -76,6 +93,15 @@ Public Class ProjektTests
             .Item("Bemerkung") = "geprüft"
             .Item("Status") = "Bearbeitet"
         End With
+        ' Scheitert das Schreiben des Projekts oder der Positionen: Meldung, Speichern bleibt frei
+        For Each strTabelle As String In {"staProjekte", "staProjekteDaten"}
+            SqlAusfuehren(strUser, "CREATE TRIGGER tgSperre BEFORE UPDATE ON " & strTabelle & " BEGIN SELECT RAISE(ABORT, 'gesperrt'); END")
+            Klicken(frmH, "frmProjektEingabeMnuProjektSpeichern")
+            Assert.Single(lstMeldungen)
+            Assert.True(toolSpeichern.Enabled)
+            SqlAusfuehren(strUser, "DROP TRIGGER tgSperre")
+            MeldungenLeeren()
+        Next
         Klicken(frmH, "frmProjektEingabeMnuProjektSpeichern")
         Assert.False(toolSpeichern.Enabled)
         Klicken(frmH, "frmProjektEingabeMnuBeenden")
@@ -144,15 +170,29 @@ Public Class ProjektTests
         Dim frmH As frmHaupt = Starten()
         Dim strID As String = Importieren()
         Dim frmL As frmProjekteListe = ListeOeffnen(frmH, strID)
-        DialogBeantworten(Of frmProjektAssistentChange)(Sub(f)
-                                                            Dim cmbPruefbuch As Control = f.Controls.Find("cmbIDPruefbuch", True)(0)
-                                                            ' Ohne Fenstermanager kommt kein Activated, mit dem der Dialog liest
-                                                            GetType(Form).GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
-                                                            Assert.True(Warten(Function() cmbPruefbuch.Visible))
-                                                            CType(cmbPruefbuch, Infragistics.Win.UltraWinEditors.UltraComboEditor).Value = strIDAlt
-                                                            f.butWeiter.PerformClick()
-                                                        End Sub)
-        Klicken(frmH, "frmProjekteListeMnuProjektPruefbuchTauschen")
+        ' Scheitert das Speichern: Meldung, der Assistent bleibt offen; eine Wahl je Aufruf
+        Dim strUser As String = Path.Combine(strSYSDBUserPfad, "RENBEDORPruef7User.fgd")
+        SqlAusfuehren(strUser, "CREATE TRIGGER tgSperre BEFORE UPDATE ON staProjekte BEGIN SELECT RAISE(ABORT, 'gesperrt'); END")
+        Dim bolOffen, bolWahlFrei As Boolean
+        For Each bolSperre As Boolean In {True, False}
+            DialogBeantworten(Of frmProjektAssistentChange)(Sub(f)
+                                                                Dim cmbPruefbuch As Control = f.Controls.Find("cmbIDPruefbuch", True)(0)
+                                                                ' Ohne Fenstermanager kommt kein Activated, mit dem der Dialog liest
+                                                                GetType(Form).GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
+                                                                Assert.True(Warten(Function() cmbPruefbuch.Visible))
+                                                                CType(cmbPruefbuch, Infragistics.Win.UltraWinEditors.UltraComboEditor).Value = strIDAlt
+                                                                bolWahlFrei = cmbPruefbuch.Enabled
+                                                                f.butWeiter.PerformClick()
+                                                                bolOffen = f.Visible
+                                                                If bolOffen Then f.butTab1Abbruch.PerformClick()
+                                                            End Sub)
+            Klicken(frmH, "frmProjekteListeMnuProjektPruefbuchTauschen")
+            Assert.False(bolWahlFrei)
+            Assert.Equal(bolSperre, bolOffen)
+            Assert.Equal(If(bolSperre, 1, 0), lstMeldungen.Count)
+            SqlAusfuehren(strUser, "DROP TRIGGER IF EXISTS tgSperre")
+            MeldungenLeeren()
+        Next
         Assert.Equal("Prüfbuch 2020", frmL.dgProjekte.Selected.Rows(0).Cells("Pruefbuch").Text)
         With GetProjekt(strID)
             Assert.Equal(strIDAlt, .IDPruefbuch)

@@ -53,6 +53,27 @@ Public Class ProxyTests
         ProxyDatenlesen()
         Assert.Equal(1, dtProxy.Rows.Count)
         Assert.Equal("grete", strSYSProxyUser)
+        ' Speichern scheitert (Tabelle nicht lesbar, dann nicht schreibbar): Meldung, der Dialog bleibt offen
+        Dim strDatei As String = Path.Combine(strSYSDBPfad, "RENBEDORPruef7.fgd")
+        Using frm3 As New frmOPTKonfiguration
+            frm3.Show()
+            frm3.txtSYSProxyUser.Text = "fritz"
+            SqlAusfuehren(strDatei, "ALTER TABLE vgProxy RENAME TO vgProxyAlt")
+            MeldungenLeeren()
+            frm3.butSchreiben.PerformClick()
+            Assert.Single(lstMeldungen)
+            Assert.False(frm3.IsDisposed)
+            Assert.Equal("grete", strSYSProxyUser)
+            SqlAusfuehren(strDatei, "ALTER TABLE vgProxyAlt RENAME TO vgProxy")
+            SqlAusfuehren(strDatei, "CREATE TRIGGER tgSperre BEFORE UPDATE ON vgProxy BEGIN SELECT RAISE(ABORT, 'gesperrt'); END")
+            MeldungenLeeren()
+            frm3.butSchreiben.PerformClick()
+            Assert.Single(lstMeldungen)
+            Assert.False(frm3.IsDisposed)
+            SqlAusfuehren(strDatei, "DROP TRIGGER tgSperre")
+        End Using
+        ProxyDatenlesen()
+        Assert.Equal("grete", strSYSProxyUser)
 
         Dim aktAnfrage As HttpWebRequest = New PruefbuchAnfrage().Anfrage()
         Dim aktProxy As WebProxy = aktAnfrage.Proxy

@@ -9,6 +9,10 @@ Public Class StartTests
         Dim frmH As frmHaupt = HauptfensterStarten()
         Assert.True(File.Exists(Path.Combine(strOrdner, "RENBEDORPruef7.fgd")))
         Assert.True(File.Exists(Path.Combine(strOrdner, "RENBEDORPruef7User.fgd")))
+        ' Die Gruppe darf die Datenbank schreiben, alle anderen nur lesen
+        Dim aktStat As Mono.Unix.Native.Stat
+        Mono.Unix.Native.Syscall.stat(Path.Combine(strOrdner, "RENBEDORPruef7.fgd"), aktStat)
+        Assert.Equal(Mono.Unix.Native.FilePermissions.S_IWGRP Or Mono.Unix.Native.FilePermissions.S_IROTH, aktStat.st_mode And (Mono.Unix.Native.FilePermissions.S_IWGRP Or Mono.Unix.Native.FilePermissions.S_IRWXO))
         Assert.NotNull(dtPruefbuch)
         With frmH.MainUltraToolbarsManager.Ribbon
             Assert.False(.Tabs("Start").Visible)

@@ -6,7 +6,7 @@ Public Class UpdateTests
 
     Private Function PruefbuchDatenLesen() As DataSet
         Dim dsDaten As New DataSet
-        GetUpdatePruefbuchClientDaten(dsDaten)
+        Assert.True(GetUpdatePruefbuchClientDaten(dsDaten))
         Return dsDaten
     End Function
 
@@ -34,7 +34,7 @@ Public Class UpdateTests
         Dim dsUp As New DataSet
         Assert.Equal("YES", MakePruefbuchServerClientAbgleich(dsUp, dsServer))
         Dim frmUpdate As New frmLokalWebUpdate
-        WriteUpdatePruefbuchServerClient(dsUp, frmUpdate, frmUpdate.bgwCopyThread)
+        Assert.True(WriteUpdatePruefbuchServerClient(dsUp, frmUpdate, frmUpdate.bgwCopyThread))
         Assert.Contains("Prüfbuch Buch B gelöscht", frmUpdate.strCopyTxtLogText)
 
         Dim dsDatei As DataSet = PruefbuchDatenLesen()
