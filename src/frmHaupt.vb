@@ -246,13 +246,6 @@ Public Class frmHaupt
         objForm.Show()
     End Sub
 
-    Private Function GetFormByName(ByVal FormName As String) As Form
-        Dim assemblyName As String
-        Dim frmType As Type
-        assemblyName = Reflection.Assembly.GetExecutingAssembly().GetName().Name & "." & FormName
-        frmType = Type.GetType(assemblyName, True, True)
-        GetFormByName = CType(Activator.CreateInstance(frmType), Form)
-    End Function
 
 
     Public Sub New()

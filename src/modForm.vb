@@ -8,7 +8,7 @@ Module modForm
 
         If Not FormIsLoaded(strFormName, frmAktuell) Then
 
-        Dim frm As Form = CType(Activator.CreateInstance(Type.GetType(Reflection.Assembly.GetExecutingAssembly().GetName().Name & "." & strFormName, True, True)), Form)
+        Dim frm As Form = GetFormByName(strFormName)
         frm.MdiParent = frmAktuell
         frm.ControlBox = False
         frm.StartPosition = FormStartPosition.CenterParent
@@ -18,6 +18,13 @@ Module modForm
 
         End If
     End Sub
+    Public Function GetFormByName(ByVal FormName As String) As Form
+        Dim assemblyName As String
+        Dim frmType As Type
+        assemblyName = Reflection.Assembly.GetExecutingAssembly().GetName().Name & "." & FormName
+        frmType = Type.GetType(assemblyName, True, True)
+        GetFormByName = CType(Activator.CreateInstance(frmType), Form)
+    End Function
     ''' <summary>
     ''' Matches on Form.Name only, not on type or caption. With no children the result is False.
     ''' </summary>
