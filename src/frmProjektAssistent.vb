@@ -98,7 +98,7 @@ Public Class frmProjektAssistent
     ''' Clears any previous file state before the dialog, so a cancelled dialog leaves an empty path
     ''' and no data.
     ''' </summary>
-    Private Sub butONLVSchemaSuchen_Click(sender As Object, e As EventArgs) Handles butONLVDatenSuchen.Click
+    Private Sub butONLVDatenSuchen_Click(sender As Object, e As EventArgs) Handles butONLVDatenSuchen.Click
         Dim SchemaFilePfad As String
 
         strXMLONLVDatenBase64 = ""
@@ -496,7 +496,7 @@ Public Class frmProjektAssistent
     ''' Every og element's lb entries are checked in document order, so the last RENBEDOR-VI entry
     ''' sets the kennung and version.
     ''' </summary>
-    Private Sub CheckOGDaten(ByRef myDocument As System.Xml.XmlDocument, ByRef aktHGNodeList As System.Xml.XmlNodeList, ByVal strNamespaceName As String, ByRef strLBKennung As String, ByRef strVersionsnummer As String)
+    Private Sub CheckOGDaten(ByRef myDocument As System.Xml.XmlDocument, ByRef aktOGNodeList As System.Xml.XmlNodeList, ByVal strNamespaceName As String, ByRef strLBKennung As String, ByRef strVersionsnummer As String)
         Dim strNr As String
         Dim strNachfolger As String
         Dim strBezeichnung As String
@@ -504,7 +504,7 @@ Public Class frmProjektAssistent
         Dim strGuid As String
 
 
-        For Each nodORDHG As System.Xml.XmlNode In aktHGNodeList
+        For Each nodORDOG As System.Xml.XmlNode In aktOGNodeList
 
             strGuid = System.Guid.NewGuid.ToString()
 
@@ -512,10 +512,10 @@ Public Class frmProjektAssistent
             strNachfolger = ""
             strBezeichnung = ""
 
-            If nodORDHG.Name = strNamespaceName & "og" Then
+            If nodORDOG.Name = strNamespaceName & "og" Then
 
                 Dim attribcOrdnungsmerkmal As System.Xml.XmlAttributeCollection
-                attribcOrdnungsmerkmal = nodORDHG.Attributes
+                attribcOrdnungsmerkmal = nodORDOG.Attributes
 
                 For Each attribOrdnungsmerkmal As System.Xml.XmlAttribute In attribcOrdnungsmerkmal
 
@@ -528,16 +528,16 @@ Public Class frmProjektAssistent
                 Next
 
 
-                For Each myHGNode As System.Xml.XmlNode In nodORDHG.ChildNodes
+                For Each myOGNode As System.Xml.XmlNode In nodORDOG.ChildNodes
                     Dim myLB As String
                     Dim strTempVersionsnummer As String
                     myLB = ""
                     ' Reset for each child, so only an lb child can set the kennung.
                     strTempVersionsnummer = ""
 
-                    Select Case myHGNode.Name.ToLower
+                    Select Case myOGNode.Name.ToLower
                         Case strNamespaceName & "lb"
-                            For Each mySubSubNode As System.Xml.XmlNode In myHGNode.ChildNodes
+                            For Each mySubSubNode As System.Xml.XmlNode In myOGNode.ChildNodes
                                 Select Case mySubSubNode.Name.ToLower
                                     Case strNamespaceName & "lbkennung"
                                         myLB = mySubSubNode.InnerXml.ToString

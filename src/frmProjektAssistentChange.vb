@@ -248,7 +248,7 @@ Public Class frmProjektAssistentChange
         cmbIDPruefbuch.ValueMember = Nothing
         cmbIDPruefbuch.DataSource = Nothing
 
-        Dim rowProjekt As System.Data.DataRow
+        Dim rowPruefbuch As System.Data.DataRow
         Dim dtPruefbuchKopie As System.Data.DataTable
 
 
@@ -259,23 +259,23 @@ Public Class frmProjektAssistentChange
             dtPruefbuchKopie = dtPruefbuch.Copy
 
             ' Delete on an accepted row only marks it and leaves it in Rows, so the loop can go
-            ' on. AcceptChanges at 442 then removes the marked rows from the copy.
-            For Each rowProjekt In dtPruefbuchKopie.Rows
-                If IsDBNull(rowProjekt.Item("ONLVSchemaNamespaceUri")) = False Then
-                    If rowProjekt.Item("ONLVSchemaNamespaceUri") <> strONLVNamespaceUri Then
-                        rowProjekt.Delete()
+            ' on. AcceptChanges after the loop then removes the marked rows from the copy.
+            For Each rowPruefbuch In dtPruefbuchKopie.Rows
+                If IsDBNull(rowPruefbuch.Item("ONLVSchemaNamespaceUri")) = False Then
+                    If rowPruefbuch.Item("ONLVSchemaNamespaceUri") <> strONLVNamespaceUri Then
+                        rowPruefbuch.Delete()
                     End If
                 Else
                     ' Prüfbuch ohne ONLVSchemaNamespaceUri NICHT anzeigen!
-                    rowProjekt.Delete()
+                    rowPruefbuch.Delete()
                 End If
 
                 ' aktuelles prüfbuch NICHT anzeigen
-                If rowProjekt.RowState <> DataRowState.Deleted Then
+                If rowPruefbuch.RowState <> DataRowState.Deleted Then
                     ' Only reached for rows not deleted above. Reading a field of a deleted row
                     ' throws, hence the RowState check before it.
-                    If rowProjekt.Item("IDPruefbuch") = strOldIDPruefbuch Then
-                        rowProjekt.Delete()
+                    If rowPruefbuch.Item("IDPruefbuch") = strOldIDPruefbuch Then
+                        rowPruefbuch.Delete()
                     End If
                 End If
             Next
@@ -284,16 +284,16 @@ Public Class frmProjektAssistentChange
 
             ' Blank entry with empty ID and name. The user can pick "none", and an empty text
             ' starts no validation.
-            rowProjekt = dtPruefbuchKopie.NewRow
-            dtPruefbuchKopie.Rows.Add(rowProjekt)
-            rowProjekt.BeginEdit()
+            rowPruefbuch = dtPruefbuchKopie.NewRow
+            dtPruefbuchKopie.Rows.Add(rowPruefbuch)
+            rowPruefbuch.BeginEdit()
 
-            rowProjekt.Item("IDPruefbuch") = ""
-            rowProjekt.Item("Bezeichnung") = ""
+            rowPruefbuch.Item("IDPruefbuch") = ""
+            rowPruefbuch.Item("Bezeichnung") = ""
 
-            rowProjekt.EndEdit()
+            rowPruefbuch.EndEdit()
 
-            rowProjekt = Nothing
+            rowPruefbuch = Nothing
 
             dtPruefbuchKopie.AcceptChanges()
 
@@ -338,7 +338,7 @@ Public Class frmProjektAssistentChange
 
 
         ' The extraction below reads newXMLDocument from this same validator, so it must run
-        ' before the validator is released at 585.
+        ' before the validator is released.
         If c_XMLXSDValidieren.validateXML(strXMLONLVDatenBase64, fdPruefbuch.ONLVSchemaBase64) = True Then
             strMeldung = strMeldung & "Die Validierung gegen das Prüfbuch-Schema war erfolgreich." & vbNewLine
         Else

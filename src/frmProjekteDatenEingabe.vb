@@ -94,7 +94,6 @@ Public Class frmProjekteDatenEingabe
         Dim aktCombo As UltraComboEditor
         Dim aktNumericEditor As UltraNumericEditor
         Dim aktRichTextBox As System.Windows.Forms.RichTextBox
-        Dim SuchName As String
 
         aktName = aktSteuerelement.Name.ToString
         ' Names shorter than three characters are skipped so the prefix Substring cannot throw.
@@ -158,8 +157,7 @@ Public Class frmProjekteDatenEingabe
                         If drAkt(aktName) = 1 Then
                             aktRadioButton.Checked = True
                         Else
-                            SuchName = "opt" & aktName & "2"
-                            aktRadioButton = FindControl(SuchName)
+                            aktRadioButton = FindControl("opt" & aktName & "2")
                             aktRadioButton.Checked = True
                         End If
                     End If

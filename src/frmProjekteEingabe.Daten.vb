@@ -699,20 +699,20 @@ Partial Public Class frmProjekteEingabe
             strSelectCmd = "SELECT IDProjekt, IDPruefbuch, IDPruefbuchZ, Projektkennung, Projektdaten, Beschreibung, ONLVDaten, ONLVNamespaceUri, ONLVSchema, Erstelldatum, Aenderung, AenderungVon"
             strSelectCmd = strSelectCmd & " FROM staProjekte"
 
-            Dim daUserDataTemp7 As OleDbDataAdapter = New OleDbDataAdapter(strSelectCmd, myConnUserData)
+            Dim daUserDataTemp As OleDbDataAdapter = New OleDbDataAdapter(strSelectCmd, myConnUserData)
 
-            Dim cbPTemp As OleDbCommandBuilder = New OleDbCommandBuilder(daUserDataTemp7)
+            Dim cbPTemp As OleDbCommandBuilder = New OleDbCommandBuilder(daUserDataTemp)
 
-            daUserDataTemp7.InsertCommand = cbPTemp.GetInsertCommand
-            daUserDataTemp7.UpdateCommand = cbPTemp.GetUpdateCommand
+            daUserDataTemp.InsertCommand = cbPTemp.GetInsertCommand
+            daUserDataTemp.UpdateCommand = cbPTemp.GetUpdateCommand
 
             ' Only rows whose state is Added or Modified are sent. AcceptChanges then marks the
             ' row Unchanged, so a second save without edits sends nothing.
-            daUserDataTemp7.Update(dsProjekt, "staProjekt")
+            daUserDataTemp.Update(dsProjekt, "staProjekt")
             dsProjekt.Tables("staProjekt").AcceptChanges()
 
             cbPTemp.Dispose()
-            daUserDataTemp7.Dispose()
+            daUserDataTemp.Dispose()
 
             Datenschreiben = True
         Catch ex As Exception

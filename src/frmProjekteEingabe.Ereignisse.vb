@@ -501,12 +501,12 @@ Partial Public Class frmProjekteEingabe
             If bolAktGeaendert = True Then
                 For Each aktform As Form In Application.OpenForms
                     If aktform.Name = "frmProjekteListe" Then
-                        Dim Children As frmProjekteListe = aktform
+                        Dim frmPL As frmProjekteListe = aktform
                         MakeStart()
-                        Children.ListFill()
-                        Children.BringActiveRowIntoView(strIDProjekt)
-                        Children.BringToFront()
-                        Children.Select()
+                        frmPL.ListFill()
+                        frmPL.BringActiveRowIntoView(strIDProjekt)
+                        frmPL.BringToFront()
+                        frmPL.Select()
                     End If
                 Next
             End If
@@ -591,7 +591,7 @@ Partial Public Class frmProjekteEingabe
         End If
     End Sub
 
-    Private Sub frmPersonenEingabe_Closed(sender As Object, e As EventArgs) Handles Me.Closed
+    Private Sub frmProjekteEingabe_Closed(sender As Object, e As EventArgs) Handles Me.Closed
 
     End Sub
 

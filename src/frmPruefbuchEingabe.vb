@@ -997,7 +997,7 @@ Public Class frmPruefbuchEingabe
 
     End Sub
 
-    Private Sub frmPersonenEingabe_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
+    Private Sub frmPruefbuchEingabe_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
 
     End Sub
 

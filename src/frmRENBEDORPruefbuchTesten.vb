@@ -75,7 +75,7 @@ Public Class frmRENBEDORPruefbuchTesten
 
     End Sub
 
-    Private Sub butTab1Reaktivieren_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butTab1Testen.Click
+    Private Sub butTab1Testen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butTab1Testen.Click
 
         ReaderVersionDatenlesen()
 

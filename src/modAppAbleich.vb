@@ -26,7 +26,7 @@ Module modAppAbleich
         Dim drDest As DataRow
         Dim dsRows() As DataRow
         Dim dcCol As DataColumn
-        Dim bolDatenfehler As Boolean = False 'Bei Datumswert Fehler
+        Dim bolAenderung As Boolean = False
         ' Only server rows are walked; client rows with no server counterpart are not touched
         ' here.
         For Each drSource In dsServer.Tables(strTable).Rows
@@ -37,7 +37,7 @@ Module modAppAbleich
                 drDest = dsRows(0)
                 ' Per-row flag: any column difference in the loop below sets it, and it decides
                 ' whether the copy pass runs.
-                bolDatenfehler = False
+                bolAenderung = False
                 'Alle Felder vergleichen (Daten in dsClient aktualisieren! Datenfeld 'upDownload' nur im EXE-Datensatz!)
                 For Each dcCol In dsServer.Tables(strTable).Columns
                     ' md5FGD is compared on its own and upper-cased on both rows, so hashes that
@@ -86,7 +86,7 @@ Module modAppAbleich
                         ' Example: "ab12" against "AB12" is no change; "ab12" against "" is a
                         ' change.
                         If UCase(strMD5Dest) <> UCase(strMD5Source) Then
-                            bolDatenfehler = True
+                            bolAenderung = True
                         End If
                     Else
                         'DB-Abgleich der Felder 
@@ -126,12 +126,12 @@ Module modAppAbleich
                             If IsDBNull(drSource(dcCol.ColumnName)) Then
                                 'Source IsNull, dest Null
                                 If IsDBNull(drDest(dcCol.ColumnName)) = False Then
-                                    bolDatenfehler = True
+                                    bolAenderung = True
                                 End If
                             Else
                                 'Source NOT IsNull
                                 If IsDBNull(drDest(dcCol.ColumnName)) Then
-                                    bolDatenfehler = True
+                                    bolAenderung = True
                                 Else
                                     'Source und dest NOT IsNull
                                     If drDest(dcCol.ColumnName) <> drSource(dcCol.ColumnName) Then
@@ -145,10 +145,10 @@ Module modAppAbleich
                                             ' client value too.
                                             Case "ArtikelLink", "ArtikelDatei", "ArtikelExt"
                                                 If Not (drSource(dcCol.ColumnName) = "" And drDest(dcCol.ColumnName) <> "") Then
-                                                    bolDatenfehler = True
+                                                    bolAenderung = True
                                                 End If
                                             Case Else
-                                                bolDatenfehler = True
+                                                bolAenderung = True
                                         End Select
                                     End If
                                 End If
@@ -159,7 +159,7 @@ Module modAppAbleich
                 ' Copy pass: every server column is written into the client row, md5FGD upper-cased.
                 ' upDownload starts False and becomes True only when the hash or one of the listed
                 ' date or article columns actually differs.
-                If bolDatenfehler Then
+                If bolAenderung Then
                     drDest.BeginEdit()
                     drDest("upDownload") = False
                     For Each dcCol In dsServer.Tables(strTable).Columns
@@ -172,28 +172,28 @@ Module modAppAbleich
                                 If IsDBNull(drSource(dcCol.ColumnName)) = False Then
                                     ' From here on the flag is reused per column and no longer
                                     ' reflects the whole row.
-                                    bolDatenfehler = False
+                                    bolAenderung = False
                                     If IsDBNull(drDest(dcCol.ColumnName)) And IsDBNull(drSource(dcCol.ColumnName)) Then
                                         'Beide IsNull --> unverändert
                                     Else
                                         If IsDBNull(drSource(dcCol.ColumnName)) Then
                                             'Source IsNull, dest Null
                                             If IsDBNull(drDest(dcCol.ColumnName)) = False Then
-                                                bolDatenfehler = True
+                                                bolAenderung = True
                                             End If
                                         Else
                                             'Source NOT IsNull
                                             If IsDBNull(drDest(dcCol.ColumnName)) Then
-                                                bolDatenfehler = True
+                                                bolAenderung = True
                                             Else
                                                 'Source und dest NOT IsNull
                                                 If drDest(dcCol.ColumnName) <> drSource(dcCol.ColumnName) Then
-                                                    bolDatenfehler = True
+                                                    bolAenderung = True
                                                 End If
                                             End If
                                         End If
                                     End If
-                                    If bolDatenfehler Then
+                                    If bolAenderung Then
                                         Select Case dcCol.ColumnName
                                             Case "Erstelldatum"
                                                 drDest("upDownload") = True
@@ -224,28 +224,28 @@ Module modAppAbleich
                                     Case "ArtikelLink", "ArtikelDatei", "ArtikelExt"
                                         If drSource(dcCol.ColumnName) = "" And drDest(dcCol.ColumnName) <> "" Then Continue For
                                 End Select
-                                bolDatenfehler = False
+                                bolAenderung = False
                                 If IsDBNull(drDest(dcCol.ColumnName)) And IsDBNull(drSource(dcCol.ColumnName)) Then
                                     'Beide IsNull --> unverändert
                                 Else
                                     If IsDBNull(drSource(dcCol.ColumnName)) Then
                                         'Source IsNull, dest Null
                                         If IsDBNull(drDest(dcCol.ColumnName)) = False Then
-                                            bolDatenfehler = True
+                                            bolAenderung = True
                                         End If
                                     Else
                                         'Source NOT IsNull
                                         If IsDBNull(drDest(dcCol.ColumnName)) Then
-                                            bolDatenfehler = True
+                                            bolAenderung = True
                                         Else
                                             'Source und dest NOT IsNull
                                             If drDest(dcCol.ColumnName) <> drSource(dcCol.ColumnName) Then
-                                                bolDatenfehler = True
+                                                bolAenderung = True
                                             End If
                                         End If
                                     End If
                                 End If
-                                If bolDatenfehler Then
+                                If bolAenderung Then
                                     Select Case dcCol.ColumnName
                                         Case "Erstelldatum"
                                             drDest("upDownload") = True

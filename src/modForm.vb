@@ -19,10 +19,10 @@ Module modForm
         End If
     End Sub
     Public Function GetFormByName(ByVal FormName As String) As Form
-        Dim assemblyName As String
+        Dim strTypName As String
         Dim frmType As Type
-        assemblyName = Reflection.Assembly.GetExecutingAssembly().GetName().Name & "." & FormName
-        frmType = Type.GetType(assemblyName, True, True)
+        strTypName = Reflection.Assembly.GetExecutingAssembly().GetName().Name & "." & FormName
+        frmType = Type.GetType(strTypName, True, True)
         GetFormByName = CType(Activator.CreateInstance(frmType), Form)
     End Function
     ''' <summary>

@@ -177,7 +177,7 @@ Module modProjektDaten
         '###########################################################################################################
         strProjektDokumentdaten = ""
         '###########################################################################################################
-        node = CType(myDocument.FirstChild, System.Xml.XmlNode)
+        node = myDocument.FirstChild
         ' Only a document whose first node is the XML declaration is read; without it the output
         ' stays empty. The root element must follow the declaration directly.
         If node.Name.ToLower = "xml" And Not IsNothing(node.NextSibling) Then
@@ -211,18 +211,18 @@ Module modProjektDaten
                 Dim strProgrammSystem As String = "" 'programmsystem
                 Dim strProgrammVersion As String = "" 'programmversion
                 ' Only the first metadaten element is read. If a child repeats, the last one wins.
-                For Each nodeKenndaten As System.Xml.XmlNode In nlMetaDaten.Item(0).ChildNodes
-                    Select Case nodeKenndaten.Name.ToLower
+                For Each nodeMetaDaten As System.Xml.XmlNode In nlMetaDaten.Item(0).ChildNodes
+                    Select Case nodeMetaDaten.Name.ToLower
                         Case Is = strTagPrefix & "erstelltam"
                             ' InnerXml keeps entity references such as "&amp;" escaped, so
                             ' HtmlDecode turns them back into plain characters before display.
-                            strErstelltAm = System.Web.HttpUtility.HtmlDecode(nodeKenndaten.InnerXml.ToString)
+                            strErstelltAm = System.Web.HttpUtility.HtmlDecode(nodeMetaDaten.InnerXml.ToString)
                         Case Is = strTagPrefix & "dateiname"
-                            strDateiname = System.Web.HttpUtility.HtmlDecode(nodeKenndaten.InnerXml.ToString)
+                            strDateiname = System.Web.HttpUtility.HtmlDecode(nodeMetaDaten.InnerXml.ToString)
                         Case Is = strTagPrefix & "programmsystem"
-                            strProgrammSystem = System.Web.HttpUtility.HtmlDecode(nodeKenndaten.InnerXml.ToString)
+                            strProgrammSystem = System.Web.HttpUtility.HtmlDecode(nodeMetaDaten.InnerXml.ToString)
                         Case Is = strTagPrefix & "programmversion"
-                            strProgrammVersion = System.Web.HttpUtility.HtmlDecode(nodeKenndaten.InnerXml.ToString)
+                            strProgrammVersion = System.Web.HttpUtility.HtmlDecode(nodeMetaDaten.InnerXml.ToString)
                     End Select
                 Next
                 ' The output order is fixed as Programmsystem, Programmversion, Erstellt am,
@@ -270,7 +270,7 @@ Module modProjektDaten
         strProjektAusschreibungsdaten = ""
         '##########################################################################################################
 
-        node = CType(myDocument.FirstChild, System.Xml.XmlNode)
+        node = myDocument.FirstChild
         If node.Name.ToLower = "xml" And Not IsNothing(node.NextSibling) Then
             node = node.NextSibling
             If Not IsNothing(node) Then
@@ -457,7 +457,7 @@ Module modProjektDaten
         strProjektkennung = ""
         '##########################################################################################################
 
-        node = CType(myDocument.FirstChild, System.Xml.XmlNode)
+        node = myDocument.FirstChild
         If node.Name.ToLower = "xml" And Not IsNothing(node.NextSibling) Then
             node = node.NextSibling
             If Not IsNothing(node) Then

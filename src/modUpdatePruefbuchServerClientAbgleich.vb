@@ -71,21 +71,21 @@ Module modUpdatePruefbuchServerClientAbgleich
     ''' table at a time.
     ''' </summary>
     Private Function MakeNeu(ByRef dsClient As DataSet, ByRef dsClientUp As DataSet) As Boolean
-        Dim drClient, drClientup As DataRow, dcCol As DataColumn, shtv As Short
-        Dim tnen(3) As String
+        Dim drClient, drClientup As DataRow, dcCol As DataColumn, intTabelle As Short
+        Dim strTabellen(3) As String
         Dim selected() As DataRow
-        tnen(1) = "staPruefbuch"
-        tnen(2) = "staPruefbuchDaten"
-        ' Only entries 1 and 2 of tnen are used.
-        For shtv = 1 To 2
+        strTabellen(1) = "staPruefbuch"
+        strTabellen(2) = "staPruefbuchDaten"
+        ' Only entries 1 and 2 of strTabellen are used.
+        For intTabelle = 1 To 2
             ' Rows whose upAenderung is null are not selected, only those set to True.
-            selected = dsClient.Tables(tnen(shtv)).Select("upAenderung = True")
+            selected = dsClient.Tables(strTabellen(intTabelle)).Select("upAenderung = True")
             'ClientUp füllen: Inhalt von dsClient nach dsClientUp (nur die Datensätze mit Veränderung)
             For Each drClient In selected
                 'Neuer Datensatz
-                drClientup = dsClientUp.Tables(tnen(shtv)).NewRow
+                drClientup = dsClientUp.Tables(strTabellen(intTabelle)).NewRow
                 drClientup.BeginEdit()
-                For Each dcCol In dsClient.Tables(tnen(shtv)).Columns
+                For Each dcCol In dsClient.Tables(strTabellen(intTabelle)).Columns
                     drClientup(dcCol.ColumnName) = drClient(dcCol.ColumnName)
                     Select Case dcCol.DataType.ToString
                         Case "System.Boolean"
@@ -98,10 +98,10 @@ Module modUpdatePruefbuchServerClientAbgleich
                 Next
                 drClientup.EndEdit()
                 'Add to UpData
-                dsClientUp.Tables(tnen(shtv)).Rows.Add(drClientup)
+                dsClientUp.Tables(strTabellen(intTabelle)).Rows.Add(drClientup)
             Next
             ' Rows added to dsClientUp are marked unchanged.
-            dsClientUp.Tables(tnen(shtv)).AcceptChanges()
+            dsClientUp.Tables(strTabellen(intTabelle)).AcceptChanges()
         Next
         'dbUp mindestd. einmal hier updaten (Manchmal wegen Fremdschlüsselfehler upDev erforderlich)
         dsClientUp.AcceptChanges()

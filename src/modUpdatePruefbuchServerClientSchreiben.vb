@@ -91,7 +91,7 @@ Module modUpdatePruefbuchServerClientSchreiben
 
 
         Dim myCTable As New DataTable
-        Dim myConn As OleDbCommand
+        Dim myCmd As OleDbCommand
         Dim myDA As OleDbDataAdapter
         Dim myBuilder As OleDbCommandBuilder
         Dim strSQL As String
@@ -127,18 +127,18 @@ Module modUpdatePruefbuchServerClientSchreiben
                     strSQL = "SELECT IDPruefbuch, AppLizenznummer, Bezeichnung, LBVIVersion, ONLVSchema, ONLVSchemaNamespaceUri, GueltigAb, GueltigBis, nAktiv, Aenderung, AenderungVon"
                     strSQL = strSQL & " FROM staPruefbuch"
 
-                    myConn = New OleDbCommand(strSQL, myConnData)
+                    myCmd = New OleDbCommand(strSQL, myConnData)
                     myCTable.Dispose()
                     myCTable = New DataTable
 
-                    myDA = New OleDbDataAdapter(myConn)
+                    myDA = New OleDbDataAdapter(myCmd)
                     myDA.Fill(myCTable)
                 Catch ex As Exception
                     ' Fehler
                     MsgBox(ex.Message, MsgBoxStyle.Critical, "RENBEDOR Prüfbuch")
                 Finally
                     myDA.Dispose()
-                    myConn.Dispose()
+                    myCmd.Dispose()
                 End Try
 
                 ' Neue Zeile anfügen  
@@ -182,19 +182,19 @@ Module modUpdatePruefbuchServerClientSchreiben
                     ' not matched against the SQL.
                     strSQL = strSQL & " WHERE IDPruefbuch = ?"
 
-                    myConn = New OleDbCommand(strSQL, myConnData)
-                    myConn.Parameters.AddWithValue("IDPruefbuch", dR("IDPruefbuch"))
+                    myCmd = New OleDbCommand(strSQL, myConnData)
+                    myCmd.Parameters.AddWithValue("IDPruefbuch", dR("IDPruefbuch"))
                     myCTable.Dispose()
                     myCTable = New DataTable
 
-                    myDA = New OleDbDataAdapter(myConn)
+                    myDA = New OleDbDataAdapter(myCmd)
                     myDA.Fill(myCTable)
                 Catch ex As Exception
                     ' Fehler
                     MsgBox(ex.Message, MsgBoxStyle.Critical, "RENBEDOR Prüfbuch")
                 Finally
                     myDA.Dispose()
-                    myConn.Dispose()
+                    myCmd.Dispose()
                 End Try
                 ' Zeile ändern  
                 If myCTable.Rows.Count > 0 Then
@@ -265,7 +265,7 @@ Module modUpdatePruefbuchServerClientSchreiben
 
 
         Dim myCTable As New DataTable
-        Dim myConn As OleDbCommand
+        Dim myCmd As OleDbCommand
         Dim myDA As OleDbDataAdapter
         Dim myBuilder As OleDbCommandBuilder
         Dim strSQL As String
@@ -293,18 +293,18 @@ Module modUpdatePruefbuchServerClientSchreiben
                     strSQL = "SELECT IDPruefbuchDaten, IDPruefbuch, LG, ULG, Pos, FPos, LGULFPos, Zeile, Pruefgut, Pruefart, Kurzbeschreibung, Beschreibung, Haeufigkeit, Veranlassung, Durchführung, Kostentragung, Grundlagen, Hilfsmittel, Dokumentation, Bemerkung, Aenderung, AenderungVon"
                     strSQL = strSQL & " FROM staPruefbuchDaten"
 
-                    myConn = New OleDbCommand(strSQL, myConnData)
+                    myCmd = New OleDbCommand(strSQL, myConnData)
                     myCTable.Dispose()
                     myCTable = New DataTable
 
-                    myDA = New OleDbDataAdapter(myConn)
+                    myDA = New OleDbDataAdapter(myCmd)
                     myDA.Fill(myCTable)
                 Catch ex As Exception
                     ' Fehler
                     MsgBox(ex.Message, MsgBoxStyle.Critical, "RENBEDOR Prüfbuch")
                 Finally
                     myDA.Dispose()
-                    myConn.Dispose()
+                    myCmd.Dispose()
                 End Try
 
                 ' Neue Zeile anfügen  
@@ -339,19 +339,19 @@ Module modUpdatePruefbuchServerClientSchreiben
                     strSQL = strSQL & " FROM staPruefbuchDaten"
                     strSQL = strSQL & " WHERE IDPruefbuchDaten = ?"
 
-                    myConn = New OleDbCommand(strSQL, myConnData)
-                    myConn.Parameters.AddWithValue("IDPruefbuchDaten", dR("IDPruefbuchDaten"))
+                    myCmd = New OleDbCommand(strSQL, myConnData)
+                    myCmd.Parameters.AddWithValue("IDPruefbuchDaten", dR("IDPruefbuchDaten"))
                     myCTable.Dispose()
                     myCTable = New DataTable
 
-                    myDA = New OleDbDataAdapter(myConn)
+                    myDA = New OleDbDataAdapter(myCmd)
                     myDA.Fill(myCTable)
                 Catch ex As Exception
                     ' Fehler
                     MsgBox(ex.Message, MsgBoxStyle.Critical, "RENBEDOR Prüfbuch")
                 Finally
                     myDA.Dispose()
-                    myConn.Dispose()
+                    myCmd.Dispose()
                 End Try
                 ' Zeile ändern  
                 If myCTable.Rows.Count > 0 Then

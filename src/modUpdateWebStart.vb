@@ -267,8 +267,8 @@ EndFunc:
                 Else
 
                     'Abholen und in DS laden
-                    Dim dtServerDaten As DataSet
-                    dtServerDaten = tmpUpdateWebDetail.dsServerDaten
+                    Dim dsServerDaten As DataSet
+                    dsServerDaten = tmpUpdateWebDetail.dsServerDaten
 
                     frmAktLokalWebUpdate.strCopyTxtLogText = Now() & " Lokaler Datenabgleich wurde gestartet" & vbCrLf & frmAktLokalWebUpdate.strCopyTxtLogText
                     frmAktLokalWebUpdate.strCopyPgbGesamtText = "Daten werden abgeglichen"
@@ -282,7 +282,7 @@ EndFunc:
                     tmpdsUpdatePruefbuchServerClient = New DataSet()
                     ' Only the exact string "YES" leads to writing. Any other return value is
                     ' treated as no updates and reported as LEER.
-                    tmpstrResult = MakePruefbuchServerClientAbgleich(tmpdsUpdatePruefbuchServerClient, dtServerDaten)
+                    tmpstrResult = MakePruefbuchServerClientAbgleich(tmpdsUpdatePruefbuchServerClient, dsServerDaten)
 
                     If tmpstrResult = "YES" Then
                         'Es sind Updates vorhanden und werden geschrieben
