@@ -44,7 +44,7 @@ Public Class RENBEDORPruefbuch
             ' CredentialCache looks up credentials by this scheme name, so it must name the scheme
             ' the proxy actually challenges with.
             Dim strAuthType As String = ""
-                Select Case strSYSProxyAuthType
+                Select Case intSYSProxyAuthType
                     Case 0
                         strAuthType = "Anonymous"
                     Case 1

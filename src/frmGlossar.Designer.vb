@@ -18,7 +18,7 @@ Partial Class frmGlossar
 
     Friend WithEvents frmGlossar_Fill_Panel As Infragistics.Win.Misc.UltraPanel
     Friend WithEvents butBeenden As Infragistics.Win.Misc.UltraButton
-    Friend WithEvents rtfLizenz As System.Windows.Forms.RichTextBox
+    Friend WithEvents rtfGlossar As System.Windows.Forms.RichTextBox
 
     'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
     'Das Bearbeiten ist mit dem Windows Form-Designer möglich.  
@@ -28,24 +28,24 @@ Partial Class frmGlossar
         Dim Appearance1 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
         Dim Appearance2 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmGlossar))
-        Me.rtfLizenz = New System.Windows.Forms.RichTextBox
+        Me.rtfGlossar = New System.Windows.Forms.RichTextBox
         Me.frmGlossar_Fill_Panel = New Infragistics.Win.Misc.UltraPanel
         Me.butBeenden = New Infragistics.Win.Misc.UltraButton
         Me.frmGlossar_Fill_Panel.ClientArea.SuspendLayout()
         Me.frmGlossar_Fill_Panel.SuspendLayout()
         Me.SuspendLayout()
         '
-        'rtfLizenz
+        'rtfGlossar
         '
-        Me.rtfLizenz.BackColor = System.Drawing.Color.White
-        Me.rtfLizenz.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.rtfLizenz.Location = New System.Drawing.Point(10, 10)
-        Me.rtfLizenz.Name = "rtfLizenz"
-        Me.rtfLizenz.ReadOnly = True
-        Me.rtfLizenz.Size = New System.Drawing.Size(780, 532)
-        Me.rtfLizenz.TabIndex = 70
-        Me.rtfLizenz.TabStop = False
-        Me.rtfLizenz.Text = ""
+        Me.rtfGlossar.BackColor = System.Drawing.Color.White
+        Me.rtfGlossar.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.rtfGlossar.Location = New System.Drawing.Point(10, 10)
+        Me.rtfGlossar.Name = "rtfGlossar"
+        Me.rtfGlossar.ReadOnly = True
+        Me.rtfGlossar.Size = New System.Drawing.Size(780, 532)
+        Me.rtfGlossar.TabIndex = 70
+        Me.rtfGlossar.TabStop = False
+        Me.rtfGlossar.Text = ""
         '
         'frmGlossar_Fill_Panel
         '
@@ -56,7 +56,7 @@ Partial Class frmGlossar
         'frmGlossar_Fill_Panel.ClientArea
         '
         Me.frmGlossar_Fill_Panel.ClientArea.Controls.Add(Me.butBeenden)
-        Me.frmGlossar_Fill_Panel.ClientArea.Controls.Add(Me.rtfLizenz)
+        Me.frmGlossar_Fill_Panel.ClientArea.Controls.Add(Me.rtfGlossar)
         Me.frmGlossar_Fill_Panel.Cursor = System.Windows.Forms.Cursors.Default
         Me.frmGlossar_Fill_Panel.Dock = System.Windows.Forms.DockStyle.Fill
         Me.frmGlossar_Fill_Panel.Location = New System.Drawing.Point(0, 0)

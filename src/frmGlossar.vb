@@ -22,7 +22,7 @@ Public Class frmGlossar
             ' and the reader below throws.
             stream = assembly.GetManifestResourceStream("LorriFen.Kurzbeschreibung_Spaltenaufbau.rtf")
             Using streamReader As IO.StreamReader = New IO.StreamReader(stream, System.Text.Encoding.UTF8)
-                rtfInhalt = CStr(streamReader.ReadToEnd())
+                rtfInhalt = streamReader.ReadToEnd()
             End Using
         Catch ex As Exception
 
@@ -30,7 +30,7 @@ Public Class frmGlossar
 
         ' Any failure while reading is swallowed above, so rtfInhalt stays empty and the window
         ' opens without text.
-        rtfLizenz.Rtf = rtfInhalt
+        rtfGlossar.Rtf = rtfInhalt
 
 
     End Sub

@@ -446,7 +446,7 @@ Public Class frmHaupt
         bolSYSInAdminGroup = objUserPrivileges.InAdminGroup
         bolSYSRunAsAdmin = objUserPrivileges.RunAsAdmin
         bolSYSIsElevated = objUserPrivileges.IsElevated
-        bolSYSIntegrityLevel = objUserPrivileges.IntegrityLevel
+        strSYSIntegrityLevel = objUserPrivileges.IntegrityLevel
         objUserPrivileges = Nothing
     End Sub
 

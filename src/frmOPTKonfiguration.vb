@@ -42,7 +42,7 @@ Public Class frmOPTKonfiguration
             txtSYSProxyPassword2.Text = txtSYSProxyPassword.Text
             txtSYSProxyDomain.Text = strSYSProxyDomain
             ' Must run after DropDownFill; the value has to match an intAuthType in the list.
-            cmbAuthentifizierungstyp.SelectedValue = CInt(strSYSProxyAuthType)
+            cmbAuthentifizierungstyp.SelectedValue = CInt(intSYSProxyAuthType)
 
         Catch Exc As ArgumentException
         Catch Exc As Exception
@@ -180,7 +180,7 @@ Public Class frmOPTKonfiguration
       strSYSProxyUser = ""
       strSYSProxyPassword = ""
       strSYSProxyDomain = ""
-      strSYSProxyAuthType = 0
+      intSYSProxyAuthType = 0
 
       ' Only the first row is used. When the table is empty, a new row gets a Guid string as
       ' IDProxy.
@@ -211,7 +211,7 @@ Public Class frmOPTKonfiguration
          strSYSProxyPassword = strDecrypt(strSYSProxyPassword)
       End If
       strSYSProxyDomain = drSource.Item("ProxyDomain")
-      strSYSProxyAuthType = drSource.Item("ProxyAuthType")
+      intSYSProxyAuthType = drSource.Item("ProxyAuthType")
 
       mySelectQuery = "SELECT IDProxy, ProxyServer, ProxyUser, ProxyPassword, ProxyDomain, ProxyAuthType"
       mySelectQuery += " FROM vgProxy"

@@ -16,7 +16,7 @@ Partial Class frmSplash
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
-    Friend WithEvents timError As System.Windows.Forms.Timer
+    Friend WithEvents timSchliessen As System.Windows.Forms.Timer
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
@@ -27,7 +27,7 @@ Partial Class frmSplash
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSplash))
         Me.lblNachrichten = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.timError = New System.Windows.Forms.Timer(Me.components)
+        Me.timSchliessen = New System.Windows.Forms.Timer(Me.components)
         Me.picAnimation = New System.Windows.Forms.PictureBox()
         CType(Me.picAnimation, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -55,9 +55,9 @@ Partial Class frmSplash
         Me.Label2.Text = "Das Programm wird geladen...."
         Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'timError
+        'timSchliessen
         '
-        Me.timError.Interval = 200
+        Me.timSchliessen.Interval = 200
         '
         'picAnimation
         '

@@ -7,14 +7,14 @@ Public Class frmSplash
     End Sub
 
     Private Sub frmSplash_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        timError.Enabled = True
+        timSchliessen.Enabled = True
     End Sub
 
     ''' <summary>
     ''' Polled every 200 ms; the flag is cleared first so a later splash does not close at once on a
     ''' stale value.
     ''' </summary>
-    Private Sub timError_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timError.Tick
+    Private Sub timSchliessen_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timSchliessen.Tick
         If bolSYSSPlashClose Then
             bolSYSSPlashClose = False
             Me.Close()

@@ -97,7 +97,7 @@ Module modDaten
         strSYSProxyUser = ""
         strSYSProxyPassword = ""
         strSYSProxyDomain = ""
-        strSYSProxyAuthType = 0
+        intSYSProxyAuthType = 0
         ' Only the first proxy row counts; any further rows are ignored.
         If dtProxy.Rows.Count > 0 Then
             aktDataRow = dtProxy.Rows(0)
@@ -111,7 +111,7 @@ Module modDaten
                 strSYSProxyPassword = strDecrypt(strSYSProxyPassword)
             End If
             If Not IsDBNull(aktDataRow("ProxyDomain")) Then strSYSProxyDomain = aktDataRow("ProxyDomain")
-            If Not IsDBNull(aktDataRow("ProxyAuthType")) Then strSYSProxyAuthType = aktDataRow("ProxyAuthType")
+            If Not IsDBNull(aktDataRow("ProxyAuthType")) Then intSYSProxyAuthType = aktDataRow("ProxyAuthType")
         End If
 
         'AppLizenzen---------------------------------------------------------------------------------------------------------
@@ -446,7 +446,7 @@ Module modDaten
         strSYSProxyUser = ""
         strSYSProxyPassword = ""
         strSYSProxyDomain = ""
-        strSYSProxyAuthType = 0
+        intSYSProxyAuthType = 0
 
         dtProxy.Dispose()
 
@@ -485,7 +485,7 @@ Module modDaten
                 strSYSProxyPassword = strDecrypt(strSYSProxyPassword)
             End If
             If Not IsDBNull(aktDataRow("ProxyDomain")) Then strSYSProxyDomain = aktDataRow("ProxyDomain")
-            If Not IsDBNull(aktDataRow("ProxyAuthType")) Then strSYSProxyAuthType = aktDataRow("ProxyAuthType")
+            If Not IsDBNull(aktDataRow("ProxyAuthType")) Then intSYSProxyAuthType = aktDataRow("ProxyAuthType")
         End If
 
         myConn.Close()

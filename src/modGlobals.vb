@@ -14,10 +14,10 @@ Module modGlobals
     Public strSYSProxyUser As String
     Public strSYSProxyDomain As String
     ''' <summary>
-    ''' Despite the prefix this is a number. GetWebRequest maps 0-9 to an authentication scheme
+    ''' GetWebRequest maps 0-9 to an authentication scheme
     ''' name; any other value leaves the scheme name empty.
     ''' </summary>
-    Public strSYSProxyAuthType As Int16 = 0
+    Public intSYSProxyAuthType As Int16 = 0
 
     Public strSYSMachineID As String
     Public strSYSAppKunde As String
@@ -57,7 +57,7 @@ Module modGlobals
     Public bolSYSInAdminGroup As Boolean = False
     Public bolSYSRunAsAdmin As Boolean = False
     Public bolSYSIsElevated As Boolean = False
-    Public bolSYSIntegrityLevel As String = ""
+    Public strSYSIntegrityLevel As String = ""
 
     Public dtProxy As DataTable
     Public dtAppLizenzen As DataTable

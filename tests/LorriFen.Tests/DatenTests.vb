@@ -43,7 +43,7 @@ Public Class DatenTests
         Assert.Equal("benutzer", strSYSProxyUser)
         Assert.Equal("geheim", strSYSProxyPassword)
         Assert.Equal("DOM", strSYSProxyDomain)
-        Assert.Equal(2S, strSYSProxyAuthType)
+        Assert.Equal(2S, intSYSProxyAuthType)
         Assert.Equal({strID}, dtPruefbuch.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("IDPruefbuch"))))
         Assert.Equal("P1", dtProjekte.Rows(0)("Projektkennung"))
         ' Die Lizenz ist gelesen, aber nicht gültig

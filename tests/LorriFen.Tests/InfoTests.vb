@@ -40,7 +40,7 @@ Public Class InfoTests
     Public Sub GlossarZeigtDieSpaltenbeschreibung()
         Dim strText As String = Nothing
         DialogBeantworten(Of frmGlossar)(Sub(f)
-                                             strText = f.rtfLizenz.Text
+                                             strText = f.rtfGlossar.Text
                                              f.butBeenden.PerformClick()
                                          End Sub)
         Klicken(frmH, "mnuHelpGlossar")

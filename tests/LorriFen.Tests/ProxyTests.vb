@@ -42,7 +42,7 @@ Public Class ProxyTests
         Assert.Equal("geheim", strDecrypt(strGespeichert))
         Assert.Equal("geheim", strSYSProxyPassword)
         Assert.Equal("proxy.example:3128", strSYSProxyServer)
-        Assert.Equal(1S, strSYSProxyAuthType)
+        Assert.Equal(1S, intSYSProxyAuthType)
         Using frm2 As New frmOPTKonfiguration
             frm2.Show()
             Assert.Equal("geheim", frm2.txtSYSProxyPassword2.Text)
